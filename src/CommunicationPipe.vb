@@ -176,15 +176,17 @@ Public Class CommunicationPipe
                     If ConnectTelnetSocket() = False Then
                         StatusText = "Error. Cannot connect to server "
                     Else
+                        result = True
                         StatusText = "Connected to server." & HostIP & ":" & HostPort
                     End If
                 Case CommunicationMethod.TCPserver
-                    Call StartTheServer()
+                    result = StartTheServer()
                     StatusText = "Server listening on" & HostIP & ":" & HostPort
             End Select
         Catch ex As Exception
 
         End Try
+        Return result
     End Function
 
     ''' <summary>

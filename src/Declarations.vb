@@ -144,7 +144,29 @@ Module Declarations
     GOING_TO_IDLE = 19
     GET_RADIO_INFO = 20
     WAIT_FOR_IO_INFO = 21
+    RADIO_IS_CONNECTED = 22   'link open in transparent (data) mode, not command mode
   End Enum
+
+  ' What the user asked for, held in CurrentOperation. The pairs share a value: the buttons set
+  ' READ, WRITE, IDLE and TXRX, while the completion in READY4COMMAND tests READ_RADIO,
+  ' WRITE_RADIO, NONE and EXIT_COMMAND_MODE.
+  Enum OPERATIONS As Integer
+    NONE = 0
+    IDLE = 0
+    READ_RADIO = 1
+    READ = 1
+    WRITE_RADIO = 2
+    WRITE = 2
+    WRITE_AND_EXIT = 3
+    LINK_TEST = 4             'Discover: +++ once the link is open
+    EXIT_COMMAND_MODE = 5
+    TXRX = 5                  'back to transparent data after EXIT
+  End Enum
+
+  Enum MACHINESTATES As Integer
+    POWERINGDOWN = 6          'OFF sent to a locator model
+  End Enum
+
 
   Enum OperatorActions As Integer
     Idle
@@ -236,3 +258,20 @@ Module Declarations
 #End Region
 
 End Module
+
+' Function of a trigger input. The UI and the radio's TRIGBITS/TRIGPOL/TRIGEX replies set
+' ACTIVEHIGH, ACTIVELOW and EXCEPTION; BuildTrigMasks counts them as OUTPUT, INHIBIT and EXCITE.
+Public Enum BITFUNCTION As Integer
+  NOTUSED = 0
+  ACTIVEHIGH = 1
+  ACTIVELOW = 2
+  EXCEPTION = 3
+  OUTPUT = 1
+  INHIBIT = 2
+  EXCITE = 3
+End Enum
+
+Public Enum BOOTLOADERS As Integer
+  BOOT_NONE = 0
+  BOOT_2012 = 1
+End Enum

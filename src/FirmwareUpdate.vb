@@ -51,7 +51,87 @@ Public Class FirmwareUpdate
 
     Public Sub New()
         InitializeComponent()
+        MyXmodem = New Xmodem
         AddHandler Timer1.Tick, AddressOf Timer1_Tick
+        Timer1.Start()
+    End Sub
+
+    Private BootTimer As New Stopwatch
+
+    ''' <summary>
+    ''' Runs the BootStates machine, one step a tick. The radio is told ATRESET at its operating
+    ''' speed, then woken with a CR every 100 ms at boot speed until it prints a line holding
+    ''' "Bootload" or "RVBL>" (HearTheBootloader), then sent FW, which its bootloader answers with
+    ''' a "&gt;" prompt before it starts the XMODEM receive. Stop or closing the form cancels, and
+    ''' every way out puts the line back to its operating settings.
+    ''' </summary>
+    Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            If CancelUpload And BootloaderState <> BootStates.IDLE And BootloaderState <> BootStates.GOTO_IDLE Then BootloaderState = BootStates.BOOTCANCELLED
+            BootStateText.Text = BootloaderState.ToString
+            Select Case BootloaderState
+                Case BootStates.STARTBOOTLOAD
+                    UploadInProgress = True
+                    HearTheBootloader = False
+                    MyXmodem.ChWriteFunction = AddressOf Manager.MyCommPipe.Write
+                    MyXmodem.StrWriteFunction = AddressOf Manager.MyCommPipe.Write
+                    MyXmodem.ByteWriteFunction = AddressOf Manager.MyCommPipe.WriteByte
+                    MyXmodem.ByteArrayWriteFunction = AddressOf Manager.MyCommPipe.WriteByteArray
+                    If SkipInitBox.Checked Then BootloaderState = BootStates.STARTSENDING Else BootloaderState = BootStates.START_RESETRADIO
+                Case BootStates.START_RESETRADIO
+                    ClearMyComData()
+                    MyXmodem.DiscardInBuffer()
+                    BootloaderState = BootStates.RESETRADIO
+                Case BootStates.RESETRADIO
+                    Manager.MyCommPipe.Write("ATRESET" & vbCr)
+                    ConfigureCommSettings(True)
+                    BootTimer.Restart()
+                    BootloaderState = BootStates.WAKEBOOTLOADER
+                Case BootStates.WAKEBOOTLOADER
+                    If HearTheBootloader Then
+                        BootloaderState = BootStates.PUTINCOMMANDMODE
+                    ElseIf BootTimer.ElapsedMilliseconds > 10000 Then
+                        BootloaderState = BootStates.FAILEDWAKUP
+                    ElseIf BootTimer.ElapsedMilliseconds Mod 100 < Timer1.Interval Then
+                        Manager.MyCommPipe.Write(vbCr)
+                    End If
+                Case BootStates.PUTINCOMMANDMODE
+                    MyXmodem.DiscardInBuffer()
+                    Manager.MyCommPipe.Write("FW" & vbCr)
+                    BootTimer.Restart()
+                    BootloaderState = BootStates.WAITCOMMANDMODE
+                Case BootStates.WAITCOMMANDMODE
+                    If MyXmodem.BytesIn.Contains(AscW(">"c)) Then
+                        BootloaderState = BootStates.HEARDBOOTLOADER
+                    ElseIf BootTimer.ElapsedMilliseconds > 5000 Then
+                        BootloaderState = BootStates.FAILEDWAKUP
+                    End If
+                Case BootStates.HEARDBOOTLOADER
+                    MyXmodem.DiscardInBuffer()
+                    BootloaderState = BootStates.STARTSENDING
+                Case BootStates.STARTSENDING
+                    MyXmodem.SendBytes(BinaryData, ByteCount, MyXmodem.ChWriteFunction, MyXmodem.StrWriteFunction)
+                    BootloaderState = BootStates.SENDINGFILE
+                Case BootStates.SENDINGFILE
+                    UpdateStatusInfo()
+                    If Not MyXmodem.TransferInProgress Then BootloaderState = BootStates.DONESENDING
+                Case BootStates.DONESENDING
+                    UpdateStatusInfo()
+                    BootloaderState = BootStates.GOTO_IDLE
+                Case BootStates.FAILEDWAKUP
+                    TransferStatusText.Text = "The radio's bootloader did not answer."
+                Case BootStates.BOOTCANCELLED
+                    MyXmodem.CancelTransfer = True
+                    TransferStatusText.Text = "Cancelled."
+                    BootloaderState = BootStates.GOTO_IDLE
+                Case BootStates.GOTO_IDLE
+                    ConfigureCommSettings(False)
+                    UploadInProgress = False
+                    CancelUpload = False
+                    BootloaderState = BootStates.IDLE
+            End Select
+        Catch ex As Exception
+        End Try
     End Sub
 
     Friend Function UpdateStatusInfo() As Boolean

@@ -37,6 +37,7 @@ Public Module INIsubs
             PrintLine(2, "AutoDetectRadio, " + Str(IsTrue(Manager.AutoDetect.Checked)))
             PrintLine(2, "FactoryFunctions, " + Str(IsTrue(Declarations.FactoryFunctions)))
             'Comm network information
+            Declarations.ManagerCommMode = Manager.MyCommPipe.MyCommMethod.ToString
             PrintLine(2, "CommMode, " + Declarations.ManagerCommMode)
             PrintLine(2, "HostIP, " + Declarations.HostIPaddress)
             PrintLine(2, "HostPort, " + Declarations.HostPortNumber.ToString)

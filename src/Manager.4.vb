@@ -37,11 +37,11 @@ Partial Public Class Manager
         Else
             Try
                 Select Case MyCommPipe.MyCommMethod
-                    Case TransportType.Serial
+                    Case CommunicationPipe.CommunicationMethod.COMport
                         ComState = csSTATE.OPEN_CONNECTION
-                    Case TransportType.TCP
+                    Case CommunicationPipe.CommunicationMethod.TCPclient
                         ComState = csSTATE.OPEN_CONNECTION
-                    Case TransportType.Socket
+                    Case CommunicationPipe.CommunicationMethod.TCPserver
                         ' For a socket, this button text means a server is listening. Pressing it
                         ' closes the server instead of opening a connection.
                         If OnLineButton.Text = "Stop Server" Then
@@ -497,11 +497,11 @@ Partial Public Class Manager
 
                 ' Left-pads the cell to four characters and keeps the last four, e.g. "1A" becomes
                 ' "001A" and "123456" becomes "3456".
-                Dim ss As String = Right("0000" + Trim(RepeaterGrid.Item(0, i - 1).Value), 4)
+                Dim ss As String = Strings.Right("0000" + Trim(RepeaterGrid.Item(0, i - 1).Value), 4)
                 ' ConvertMask binds its two outputs in the opposite order for the second column,
                 ' so each ATX line carries s1 b1 b2 s2.
                 ConvertMask(ss, s1, b1)
-                ss = Right("0000" + Trim(RepeaterGrid.Item(1, i - 1).Value), 4)
+                ss = Strings.Right("0000" + Trim(RepeaterGrid.Item(1, i - 1).Value), 4)
                 ConvertMask(ss, b2, s2)
                 ' Str(3) yields " 3", so Trim gives "3"; rows are numbered from 1, and a carriage
                 ' return ends the line.

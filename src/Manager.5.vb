@@ -257,8 +257,8 @@ Partial Public Class Manager
             ' remembered. "C:\Radios\A1.rdax" becomes "C:\Radios\". A path with no backslash ends
             ' empty, and the next save then opens ManagerDataDir.
             Do While (LastStoreDirectory.Length > 0) And ch = False
-                If Not Right(LastStoreDirectory, 1) = "\" Then
-                    LastStoreDirectory = Left(LastStoreDirectory, LastStoreDirectory.Length - 1)
+                If Not Strings.Right(LastStoreDirectory, 1) = "\" Then
+                    LastStoreDirectory = Strings.Left(LastStoreDirectory, LastStoreDirectory.Length - 1)
                 Else
                     ch = True
                 End If
@@ -439,9 +439,9 @@ Partial Public Class Manager
             If RepeaterGrid(0, k - 1).Value = "*" Then RepeaterGrid(0, k - 1).Value = "****"
             ' Left-pads to four characters and keeps only the last four. "1A" becomes "001A",
             ' "12345" becomes "2345", and an empty cell becomes "0000".
-            tmp = Right("0000" & Trim(RepeaterGrid(1, k - 1).Value), 4)
+            tmp = Strings.Right("0000" & Trim(RepeaterGrid(1, k - 1).Value), 4)
             RepeaterGrid(1, k - 1).Value = tmp
-            tmp = Right("0000" & Trim(RepeaterGrid(0, k - 1).Value), 4)
+            tmp = Strings.Right("0000" & Trim(RepeaterGrid(0, k - 1).Value), 4)
             RepeaterGrid(0, k - 1).Value = tmp
         Next
     End Sub
@@ -569,11 +569,11 @@ Partial Public Class Manager
 
                         ' A Bandwidth value not listed here leaves the node text empty.
                         Select Case f.Bandwidth
-                            Case Bandwidth.level.NARROW
+                            Case Frequency.BANDWIDTHTYPES.NARROW
                                 bwstr = "N"
-                            Case Bandwidth.level.MIDBAND
+                            Case Frequency.BANDWIDTHTYPES.MIDBAND
                                 bwstr = "?" 'future
-                            Case Bandwidth.level.WIDE
+                            Case Frequency.BANDWIDTHTYPES.WIDE
                                 bwstr = "W"
                         End Select
                         FreqTree.Nodes(ch1).Nodes(2).Text = bwstr

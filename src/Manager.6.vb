@@ -319,7 +319,8 @@ Partial Public Class Manager
     Private Sub ComPortList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComPortList.SelectedIndexChanged
 
         If MyCommPipe Is Nothing Then Exit Sub
-
+        ' The entry picked, a port or a TCP method, is what manager.ini brings back at start.
+        ManagerIOport = ComPortList.SelectedItem
 
         ' Items are matched by their literal text. Any other entry is taken as a serial port name.
         If ComPortList.SelectedItem = "TCP Client" Then
@@ -346,7 +347,6 @@ Partial Public Class Manager
         MyCommPipe.SetCommMethod(CommunicationPipe.CommunicationMethod.COMport)
         COMportMode() 'Turn on com port options and turn off telnet options
 
-        ManagerIOport = ComPortList.SelectedItem
 
 
         MyCommPipe.COMbaud = StringToInt(COMBaudBox.Text)

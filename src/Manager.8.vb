@@ -38,10 +38,10 @@ Partial Public Class Manager
                     Case CommunicationPipe.CommunicationMethod.COMport
                         OnLineButton.Text = "Listen"
                         StatusTextTop.Text = ComPortList.Text & " is closed."
-                    Case CommunicationPipe.CommunicationMethod.TCPIPsocket
+                    Case CommunicationPipe.CommunicationMethod.TCPclient
                         OnLineButton.Text = "Connect"
                         StatusTextTop.Text = "TCP socket not connected."
-                    Case CommunicationPipe.CommunicationMethod.TCPIPserver
+                    Case CommunicationPipe.CommunicationMethod.TCPserver
                         OnLineButton.Text = "Listen"
                         StatusTextTop.Text = "TCP server is closed."
                 End Select
@@ -60,22 +60,24 @@ Partial Public Class Manager
                 BandScopeButton.Enabled = False
                 ErrorLog = ""
 
-            ' This state does not change ComState itself. ConnectPipe is called again on every
-            ' call while the state remains.
+            Case csSTATE.OPEN_CONNECTION
+                ComState = csSTATE.WAITING_TO_CONNECT
+
+            ' The link is opened once. A TCP client or server then waits in COMOPEN_BUT_OFFLINE
+            ' for the other end; a link that cannot be opened goes back to IDLE.
             Case csSTATE.WAITING_TO_CONNECT
                 ClearMyComData()
                 MyCommPipe.HostIP = HostIPaddress
                 MyCommPipe.HostPort = HostPortNumber
-                MyCommPipe.ConnectPipe()
-                ComState = csSTATE.WAITING_TO_CONNECT
+                If MyCommPipe.ConnectPipe() Then ComState = csSTATE.COMOPEN_BUT_OFFLINE Else ComState = csSTATE.IDLE
 
             Case csSTATE.COMOPEN_BUT_OFFLINE
-                ' Only a link test starts the +++ search. Otherwise the state waits here.
+                ' Only a link test starts the +++ search. Otherwise the link is used transparently.
                 If MyCommPipe.Connected Then
                     If CurrentOperation = Operations.LINK_TEST Then
                         ComState = csSTATE.SEND_PLUSPLUSPLUS
                     Else
-                        ComState = csSTATE.COMOPEN_BUT_OFFLINE
+                        ComState = csSTATE.RADIO_IS_CONNECTED
                     End If
                 End If
                 ' The timeout check comes after the link test check, so an open COM port or TCP
@@ -86,13 +88,13 @@ Partial Public Class Manager
                             ComState = csSTATE.IDLE
                             MyCommPipe.Close()
                         End If
-                    Case CommunicationPipe.CommunicationMethod.TCPIPsocket
+                    Case CommunicationPipe.CommunicationMethod.TCPclient
                         StatusTextTop.Text = "TCP client calling " & MyCommPipe.InterfaceText
                         If MyCommPipe.TimeSinceOpen > 5 Then
                             ComState = csSTATE.IDLE
                             MyCommPipe.Close()
                         End If
-                    Case CommunicationPipe.CommunicationMethod.TCPIPserver
+                    Case CommunicationPipe.CommunicationMethod.TCPserver
                         OnLineButton.Text = "Stop Server"
                         StatusTextTop.Text = "Server listening on " & MyCommPipe.HostPort.ToString
                 End Select
@@ -580,7 +582,7 @@ Partial Public Class Manager
 
         Select Case MyCommPipe.MyCommMethod
 
-            Case CommunicationPipe.CommunicationMethod.TCPIPsocket
+            Case CommunicationPipe.CommunicationMethod.TCPclient
 
                 If ConnectedInCommandMode = False Then
                     BandBox.Visible = False
@@ -625,7 +627,7 @@ Partial Public Class Manager
                 CB_DTROn.Enabled = MyCommPipe.Connected
                 CB_RTSOn.Enabled = MyCommPipe.Connected
 
-            Case CommunicationPipe.CommunicationMethod.TCPIPserver
+            Case CommunicationPipe.CommunicationMethod.TCPserver
 
 
         End Select

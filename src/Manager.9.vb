@@ -6,8 +6,6 @@ Imports System.IO
 Partial Public Class Manager
     Inherits System.Windows.Forms.Form
 
-    Private Property TCPServerIP As System.Windows.Forms.ComboBox
-
     Private Sub FreqTree_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles FreqTree.KeyPress
         Try
             Dim tmpTree As TreeView = FreqTree

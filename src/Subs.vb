@@ -496,6 +496,66 @@ Module Subs
         Catch ex As Exception
         End Try
     End Function
+    ''' <summary>
+    ''' Lists the setting's FeatureList by description, positioned on its current Value, and writes
+    ''' each choice back to the setting. Tag holds the setting whose handler is attached, so a
+    ''' rebuild for another model detaches it first. Returns True only when the list is shown.
+    ''' </summary>
+    Public Function InitializeDropCombo(ByRef cb As ComboBox, ByRef fs As FeatureSetting) As Boolean
+        Try
+            If TypeOf cb.Tag Is FeatureSetting Then RemoveHandler cb.SelectedIndexChanged, AddressOf CType(cb.Tag, FeatureSetting).ComboBox_SelectedIndexChanged
+            cb.Tag = Nothing
+            If fs Is Nothing Then
+                cb.Visible = False
+                cb.Enabled = False
+                Return False
+            End If
+            ' Filling the list raises the form's own SelectedIndexChanged handlers, which may copy
+            ' the first entry into the model, so the value is kept aside first.
+            Dim v As String = fs.Value
+            cb.DataSource = Nothing
+            cb.DisplayMember = "ListedText"
+            cb.DataSource = fs.FeatureList
+            cb.SelectedIndex = fs.FeatureList.FindIndex(Function(s As Setting) s.Value.ToUpper.Trim = v.ToUpper.Trim)
+            fs.ChangeValue(v)
+            AddHandler cb.SelectedIndexChanged, AddressOf fs.ComboBox_SelectedIndexChanged
+            cb.Tag = fs
+            cb.Enabled = VersionIsAtLeast(fs.MinVersion)
+            cb.Visible = Not fs.Expert Or ProgramOperation = viewMODES.EXPERT
+            Return Not fs.Expert Or ProgramOperation = viewMODES.EXPERT
+        Catch ex As Exception
+        End Try
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Lists the mask's bits by description, checked from its Value, and keeps the mask in step
+    ''' with the checks. The same visibility rules as InitializeDropCombo apply.
+    ''' </summary>
+    Public Sub InitializeCheckedListFeatures(ByRef clb As CheckedListBox, ByRef bm As BinMaskedSetting)
+        Try
+            If TypeOf clb.Tag Is BinMaskedSetting Then RemoveHandler clb.SelectedValueChanged, AddressOf CType(clb.Tag, BinMaskedSetting).SelectedValueChanged
+            clb.Tag = Nothing
+            clb.Items.Clear()
+            If bm Is Nothing Then
+                clb.Visible = False
+                clb.Enabled = False
+                Exit Sub
+            End If
+            clb.DisplayMember = "ListedText"
+            For Each bf As BinaryFeature In bm.BitList
+                clb.Items.Add(bf)
+            Next
+            bm.MyCheckListbox = clb
+            bm.UpdateCLB()
+            AddHandler clb.SelectedValueChanged, AddressOf bm.SelectedValueChanged
+            clb.Tag = bm
+            clb.Enabled = VersionIsAtLeast(bm.MinVersion)
+            clb.Visible = Not bm.Expert Or ProgramOperation = viewMODES.EXPERT
+        Catch ex As Exception
+        End Try
+    End Sub
+
     Public Sub InitializeHexTextBox(ByRef mtb As System.Windows.Forms.MaskedTextBox, ByRef fl As HexSetting)
         Try
             mtb.DataBindings.Clear()

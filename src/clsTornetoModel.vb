@@ -550,6 +550,7 @@ Public Class Frequency
         WIDE = 0
         NARROW = 1
         UNKNOWN = 2
+        MIDBAND = 3 'future
     End Enum
     Public ChannelNumber As Integer = 0
     Public Description As String = ""

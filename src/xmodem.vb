@@ -646,23 +646,6 @@ Public Class Xmodem
         target = value
         Return value
     End Function
-    Function CRC16A(ByVal Buffer() As Byte, ByVal index As Integer, ByVal len As Integer) As Long
-        Dim i As Long
-        Dim tmp, crc As Long
-        crc = 0
-        For i = index To index + len - 1
-            tmp = CLng(Buffer(i)) * 256
-            crc = crc Xor tmp
-            For j As Integer = 0 To &HFF
-                If (crc And &H8000) <> 0 Then
-                    crc = ((crc * 2) Xor &H1021) And &HFFFF
-                Else
-                    crc = (crc * 2) And &HFFFF
-                End If
-            Next
-        Next
-        Return (crc And &HFFFF)
-    End Function
     Private SendThread As Thread
     Private BytestoSend() As Byte
     Friend ByteCountToSend As Integer
