@@ -230,7 +230,7 @@ Partial Public Class Manager
 
     Function ChangeRadioModel(ByRef radmod As String) As Boolean
         Try
-            Dim i As Integer = FindRadioByDescription(ModelNumBox.SelectedItem)
+            Dim i As Integer = FindRadioByDescription(radmod)
             If i >= 0 Then
                 ' Relies on ModelNumBox items being in the same order as MyRadios, since a
                 ' MyRadios index is used as the combo index.

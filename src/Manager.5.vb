@@ -402,7 +402,9 @@ Partial Public Class Manager
         Dim fname As String
         Try
             fname = ModelNumBox.SelectedItem.ToString
-
+            ' The profiles are built anew, so the model found holds its defaults, not the values
+            ' read or edited since.
+            InitializeRadioList()
 
             Dim tempradio As TornetoModel = RadioConfigurations.FindRadioModel(fname)
             ' An unknown model name keeps the current radio, but the pending checks are still

@@ -561,10 +561,11 @@ Module Subs
             mtb.DataBindings.Clear()
             If Not fl Is Nothing Then
                 Dim binder As New Binding("Text", fl, "ValueProperty", True, DataSourceUpdateMode.OnPropertyChanged)
-                mtb.DataBindings.Add(binder)
                 ' The mask accepts at most four letters or digits and does not restrict them to
-                ' hex.
+                ' hex. It is set before the binding, since setting a mask may clear the text,
+                ' which the binding would then write back into the setting.
                 mtb.Mask = "aaaa"
+                mtb.DataBindings.Add(binder)
                 If fl.MinVersion.Trim.Length > 0 Then
                     If VersionIsAtLeast(fl.MinVersion) = False Then
                         mtb.Visible = True

@@ -46,7 +46,8 @@ Module Harness
                         If f.Modal Or f.GetType.Name.Contains("MessageBox") Then
                             Dim b As Button = AllControls(f).OfType(Of Button).FirstOrDefault(Function(x) x.Text.Replace("&", "").Contains(answerText))
                             If b IsNot Nothing Then
-                                said = String.Join(" ", AllControls(f).Where(Function(x) Not TypeOf x Is Button).Select(Function(x) x.Text))
+                                ' Mono draws a message box's text itself, so it is read from the form's fields.
+                                said = String.Join(" ", f.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Where(Function(x) x.FieldType Is GetType(String)).Select(Function(x) CStr(x.GetValue(f))))
                                 b.PerformClick()
                                 Return True
                             End If
@@ -55,6 +56,22 @@ Module Harness
                     Return False
                 End Function, seconds)
         Return said
+    End Function
+
+    ' Types a file name into the open file dialog and presses its button.
+    Public Function FileDialog(ByVal file As String, ByVal button As String) As Boolean
+        Return WaitFor(Function()
+                           For Each f As Form In Application.OpenForms
+                               Dim ok As Button = AllControls(f).OfType(Of Button).FirstOrDefault(Function(x) x.Text.Replace("&", "") = button)
+                               Dim name As ComboBox = AllControls(f).OfType(Of ComboBox).FirstOrDefault(Function(x) x.DropDownStyle = ComboBoxStyle.DropDown)
+                               If f.Modal AndAlso ok IsNot Nothing AndAlso name IsNot Nothing Then
+                                   name.Text = file
+                                   ok.PerformClick()
+                                   Return True
+                               End If
+                           Next
+                           Return False
+                       End Function)
     End Function
 
     Public Function AllControls(ByVal c As Control) As IEnumerable(Of Control)

@@ -1,0 +1,79 @@
+Imports WindowsApplication1
+
+''' <summary>
+''' The jobs that need no radio: model select, the views, drop-down settings, radio setup files,
+''' About and My IP Address.
+''' </summary>
+Public Class OfflineTests
+    Public Sub New()
+        Harness.Start()
+        Harness.Disconnect()
+    End Sub
+
+    Private Sub PickModel(ByVal model As String)
+        OnUi(Sub() M().ModelNumBox.SelectedItem = model)
+    End Sub
+
+    <Fact>
+    Public Sub ModelSelectRebuildsTheTabs()
+        PickModel("RV-M7-GX")
+        Assert.Equal("RV-M7-GX", OnUi(Function() CurrentRadio.ModelNumber.Value))
+        Assert.Equal(5, OnUi(Function() M().FreqTree.Nodes.Count))
+        Assert.True(OnUi(Function() M().GPSmodeGroup.Enabled))
+        PickModel("RV-M7")
+        Assert.Equal(6, OnUi(Function() M().FreqTree.Nodes.Count))
+        Assert.False(OnUi(Function() M().GPSmodeGroup.Enabled))
+    End Sub
+
+    <Fact>
+    Public Sub ExpertViewAddsTheBandwidthNodes()
+        PickModel("RV-M7-SM")
+        OnUi(Sub() M().ToolStripMenuItem9.PerformClick())
+        Assert.Equal(viewMODES.EXPERT, OnUi(Function() ProgramOperation))
+        Assert.Equal(3, OnUi(Function() M().FreqTree.Nodes(0).Nodes.Count))
+        OnUi(Sub() M().ToolStripMenuItem8.PerformClick())
+        Assert.Equal(viewMODES.BASIC, OnUi(Function() ProgramOperation))
+        Assert.Equal(2, OnUi(Function() M().FreqTree.Nodes(0).Nodes.Count))
+    End Sub
+
+    <Fact>
+    Public Sub DropDownShowsTheValueAndWritesTheChoiceBack()
+        PickModel("RV-M7")
+        OnUi(Sub() M().Serial1BaudList.SelectedIndex = 5)
+        Assert.Equal("5", OnUi(Function() CurrentRadio.ComPorts(0).BaudRate.Value))
+        Assert.True(OnUi(Function() M().Update3.Checked))
+        OnUi(Sub() M().BuildFeatureTabs(CurrentRadio))
+        Assert.Equal("38400", OnUi(Function() M().Serial1BaudList.Text))
+    End Sub
+
+    <Fact>
+    Public Sub SetupSavedForOneModelLoadsIntoThatModel()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath, "setup-" & Harness.Port & ".rdax")
+        PickModel("RV-M7-GX")
+        OnUi(Sub() M().MyIDBox.Text = "00AB")
+        OnUi(Sub() M().BeginInvoke(New Action(Sub() M().ToolStripMenuItem3.PerformClick())))
+        Assert.True(Harness.FileDialog(file, "Save"))
+        Assert.True(WaitFor(Function() IO.File.Exists(file)))
+        PickModel("RV-M7")
+        OnUi(Sub() M().BeginInvoke(New Action(Sub() M().ToolStripMenuItem2.PerformClick())))
+        Assert.True(Harness.FileDialog(file, "Open"))
+        Assert.True(WaitFor(Function() M().ModelNumBox.Text = "RV-M7-GX"))
+        Assert.Equal("00AB", OnUi(Function() CurrentRadio.MyID.Value))
+        Assert.Equal("00AB", OnUi(Function() M().MyIDBox.Text))
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsProductAndVersion()
+        OnUi(Sub() M().ToolStripMenuItem14.PerformClick())
+        Dim about As Form = OnUi(Function() Application.OpenForms.OfType(Of AboutBox1).First)
+        Assert.Contains("Radio Manager", OnUi(Function() about.Controls(0).Text))
+        Assert.Contains("Version 1.0.0.0", OnUi(Function() about.Controls(0).Text))
+        OnUi(Sub() about.Close())
+    End Sub
+
+    <Fact>
+    Public Sub MyIpAddressListsTheAddresses()
+        OnUi(Sub() M().BeginInvoke(New Action(Sub() M().ToolStripMenuItem10.PerformClick())))
+        Assert.Contains("Interface count:", Harness.Answer("OK"))
+    End Sub
+End Class
