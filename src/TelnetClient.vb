@@ -246,8 +246,9 @@ Public Class TelnetClient
                     ' do not try to reconnect if user has sent a close (disconnect flag)
 
 
-                    ' reconnect the physical connection if OKtoConnect = TRUE
-                    If (OKtoConnect = True) And (OKtoRun = True) And (ClientSocket.Client Is Nothing = False) Then
+                    ' reconnect the physical connection if OKtoConnect = TRUE. A socket closed before
+                    ' its stream was taken has no Client left, and a new one is made all the same.
+                    If (OKtoConnect = True) And (OKtoRun = True) Then
                         ConnectionErrorText = ""
                         Try
                             ' telnet is not connected or port dead so force a connect by using a new socket connection
