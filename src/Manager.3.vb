@@ -354,6 +354,7 @@ Partial Public Class Manager
                     Subs.StoreNumericValue(ProxTrigger, X)
                 End If
             Case "TRIGBITS"
+                X = HexAsciiToInt(ParmS) ' written in hex by StoreTrigSettings
                 If ParmCount > 0 And CurrentRadio.GPSfeatures IsNot Nothing Then
                     For Ndx As Integer = 0 To CurrentRadio.GPSfeatures.TrigBits.Count - 1
                         ' Bit n of X set makes trigger n ACTIVEHIGH, and bit n clear makes it
@@ -370,6 +371,7 @@ Partial Public Class Manager
                 End If
 
             Case "TRIGEX"
+                X = HexAsciiToInt(ParmS) ' written in hex by StoreTrigSettings
                 If ParmCount > 0 Then
                     For Ndx As Integer = 0 To CurrentRadio.GPSfeatures.TrigBits.Count
                         ' Each set bit marks that trigger as an exception. Clear bits keep what
@@ -393,6 +395,7 @@ Partial Public Class Manager
 
                 End If
             Case "TRIGPOL"
+                X = HexAsciiToInt(ParmS) ' written in hex by StoreTrigSettings
                 If ParmCount > 0 Then
                     For Ndx As Integer = 0 To CurrentRadio.GPSfeatures.TrigBits.Count - 1
 

@@ -101,8 +101,9 @@ Partial Public Class Manager
             Dim index As Integer = e.Index
             Dim sendlist As CheckedListBox = CType(sender, CheckedListBox)
             ' Every checked item is cleared and the clicked item is then forced to Checked. The
-            ' list acts as a single choice, and the clicked item always ends checked.
-            For Each temp1 As Integer In sendlist.CheckedIndices
+            ' list acts as a single choice, and the clicked item always ends checked. The checked
+            ' indices are copied first, since clearing them changes the collection.
+            For Each temp1 As Integer In sendlist.CheckedIndices.Cast(Of Integer).ToList
                 sendlist.SetItemCheckState(temp1, CheckState.Unchecked)
                 'Reset(currect/primary) list to unchecked
             Next

@@ -562,9 +562,9 @@ Module Subs
             If Not fl Is Nothing Then
                 Dim binder As New Binding("Text", fl, "ValueProperty", True, DataSourceUpdateMode.OnPropertyChanged)
                 ' The mask accepts at most four letters or digits and does not restrict them to
-                ' hex. It is set before the binding, since setting a mask may clear the text,
-                ' which the binding would then write back into the setting.
-                mtb.Mask = "aaaa"
+                ' hex. It is set only when it differs and before the binding, since setting a
+                ' mask may clear the text, which a binding, even a cleared one, writes back.
+                If mtb.Mask <> "aaaa" Then mtb.Mask = "aaaa"
                 mtb.DataBindings.Add(binder)
                 If fl.MinVersion.Trim.Length > 0 Then
                     If VersionIsAtLeast(fl.MinVersion) = False Then

@@ -204,8 +204,9 @@ Public Class Radio
             Case "ATX"
                 If parm.Length = 0 Then
                     reply = String.Join(vbCrLf, Enumerable.Range(1, 4).Select(Function(n) "ENTRY " & n & " " & Repeater(n)))
-                ElseIf Val(parm) >= 1 AndAlso Val(parm) <= 4 Then
-                    Repeater(CInt(Val(parm))) = String.Join(" ", parm.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries).Skip(1))
+                Else
+                    Dim words As String() = parm.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
+                    If words(0) >= "1" And words(0) <= "4" And words.Length = 5 Then Repeater(CInt(words(0))) = String.Join(" ", words.Skip(1))
                 End If
             Case "BAND"
                 reply = "UHF 450.000 470.000"
