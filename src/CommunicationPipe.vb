@@ -362,10 +362,10 @@ Public Class CommunicationPipe
             Select Case MyCommMethod
                 Case CommunicationMethod.COMport
                     If Not RS232Port.IsOpen Then Return False
-                    RS232Port.Write(CStr(b))
+                    RS232Port.Write(New Byte() {b}, 0, 1)
                     Return True
                 Case CommunicationMethod.TCPclient
-                    MyTelnetClient.Write(b)
+                    MyTelnetClient.WriteBytes(New Byte() {b})
                     Return True
                 Case CommunicationMethod.TCPserver
                     Call MyTelnetServer.Write(b)
