@@ -114,6 +114,7 @@ Partial Public Class Manager
             TestChannel.Value = 1
 
 
+            Call SetupFactoryObjects()
             Call NoFactorySettings()
 
             'Create a list of available com ports

@@ -698,7 +698,7 @@ Partial Public Class Manager
             ' queue.
             MyCommPipe.Write("" + vbCr)
             MyCommPipe.Write("" + vbCr)
-            RadioIsTransmitting = True
+            RadioIsTransmitting = False
             UnkeyButton.BackColor = TXsquarebutton.BackColor
         End If
     End Sub

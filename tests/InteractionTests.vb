@@ -1,0 +1,205 @@
+Imports WindowsApplication1
+Imports System.Reflection
+
+''' <summary>
+''' The Interaction tab, the terminal, file send, the factory box, the Tech Table and OFF, against
+''' the stand-in.
+''' </summary>
+Public Class InteractionTests
+    Public Sub New()
+        Harness.Start()
+    End Sub
+
+    ' Raises one of a control's own events, as a user's key, mouse or drop does.
+    Private Sub Raise(ByVal c As Control, ByVal name As String, ByVal e As EventArgs)
+        OnUi(Sub() GetType(Control).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {e}))
+    End Sub
+
+    Private Sub Type(ByVal c As Control, ByVal text As String)
+        For Each ch As Char In text
+            Raise(c, "OnKeyPress", New KeyPressEventArgs(ch))
+        Next
+    End Sub
+
+    Private Function Heard(ByVal text As String, Optional ByVal seconds As Double = 10) As Boolean
+        Return WaitFor(Function() Harness.RadioLog.ToString.Contains(text), seconds)
+    End Function
+
+    ' The buttons used here sit on the Interaction tab, which the user opens first.
+    Private Sub Discover()
+        Assert.True(Harness.Discover())
+        OnUi(Sub() M().Interaction.SelectedTab = M().InteractionTab)
+    End Sub
+
+    Private Sub ConnectTransparent()
+        Harness.Disconnect()
+        OnUi(Sub() M().OnLineButton.PerformClick())
+        Assert.True(WaitFor(Function() ComState = csSTATE.RADIO_IS_CONNECTED))
+    End Sub
+
+    <Fact>
+    Public Sub PingShowsTheReportOrTheTimeout()
+        Harness.Radio.AbsentIDs.Add("0043")
+        Discover()
+        OnUi(Sub()
+                 M().PingIDbox.Text = "0042"
+                 M().PingButton.PerformClick()
+             End Sub)
+        Assert.True(WaitFor(Function() M().PingResult.Text = "OK. From 42 (-87dBm)"), OnUi(Function() M().PingResult.Text))
+        OnUi(Sub()
+                 M().PingIDbox.Text = "0043"
+                 M().PingButton.PerformClick()
+             End Sub)
+        Assert.True(WaitFor(Function() M().PingResult.Text = "Timed Out. No Response."), OnUi(Function() M().PingResult.Text))
+        Harness.Disconnect()
+    End Sub
+
+    <Fact>
+    Public Sub PingReportParsing()
+        Dim from As Integer = 0
+        Dim text As String = ""
+        OnUi(Sub()
+                 Lines(1) = "junk"
+                 Lines(2) = "<RPR>"
+                 Lines(3) = "FROM=0123"
+                 Lines(4) = "-91</RPR>"
+                 NewComms.TotalLines = 4
+                 ParseRPRresponse(from, text)
+             End Sub)
+        Assert.Equal(123, from)
+        Assert.Equal("-91", text)
+    End Sub
+
+    <Fact>
+    Public Sub StatisticsAreShownInTheTerminal()
+        Discover()
+        OnUi(Sub() M().Button4.PerformClick())
+        Assert.True(Heard("> Stat 1"))
+        Assert.True(WaitFor(Function() M().TerminalWindow.Text.Contains("Statistics 1")))
+        Harness.Disconnect()
+    End Sub
+
+    <Fact>
+    Public Sub TerminalKeysReachTheRadioAndEscapeClears()
+        Assert.True(Harness.Discover())
+        Dim term As Control = OnUi(Function() M().TerminalWindow)
+        Type(term, "ATSL" & vbCr)
+        Assert.True(Heard("> ATVR" & Environment.NewLine & "> ATSL"))
+        Assert.True(WaitFor(Function() M().TerminalWindow.Text.Contains("10042")))
+        Type(term, ChrW(27))
+        Assert.Equal("", OnUi(Function() M().TerminalWindow.Text))
+        Raise(term, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0))
+        Assert.True(OnUi(Function() MyTerminal.Visible))
+        Harness.Disconnect()
+        ConnectTransparent()
+        OnUi(Sub() MyTerminal.PPPbutton.PerformClick())
+        Assert.True(Heard("+++ command mode" & Environment.NewLine, 5))
+        OnUi(Sub() MyTerminal.Hide())
+        Harness.Disconnect()
+    End Sub
+
+    <Fact>
+    Public Sub DroppedFileIsSentLineByLine()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath, "lines-" & Harness.Port & ".txt")
+        IO.File.WriteAllText(file, "AB" & vbLf & "C" & vbLf)
+        ConnectTransparent()
+        Dim data As New DataObject(DataFormats.FileDrop, New String() {file})
+        Raise(OnUi(Function() M().TerminalWindow), "OnDragDrop", New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+        Dim sender As FileTransmit = OnUi(Function() Application.OpenForms.OfType(Of FileTransmit).First)
+        OnUi(Sub() sender.sendButton.PerformClick())
+        Assert.True(Heard("41 42 0A 43 0A "))
+        Assert.True(WaitFor(Function() sender.sendButton.Visible))
+        OnUi(Sub() sender.Close())
+        Harness.Disconnect()
+    End Sub
+
+    <Fact>
+    Public Sub FactoryFunctionsSendTheirCommands()
+        Discover()
+        OnUi(Sub()
+                 M().FactoryBox.Visible = True
+                 M().Button3.PerformClick()
+                 M().Button8.PerformClick()
+                 M().Button6.PerformClick()
+                 M().Ch5button.PerformClick()
+             End Sub)
+        Assert.True(Heard("> ATTD 1"))
+        Assert.True(Heard("> ATPO 10"))
+        Assert.True(Heard("> ATRA"))
+        Assert.True(Heard("> ATFX 5"))
+        Assert.True(WaitFor(Function() M().CarrierDetectThreshold.Enabled AndAlso M().CarrierDetectThreshold.Value = -110))
+        Harness.Disconnect()
+    End Sub
+
+    <Fact>
+    Public Sub TechTableSendsRowsAndKeepsThem()
+        ConnectTransparent()
+        Dim table As DefaultValues = OnUi(Function()
+                                              Dim t As DefaultValues = Global.WindowsApplication1.My.MyProject.Forms.DefaultValues
+                                              t.Show()
+                                              t.ValuesGrid.Rows.Clear()
+                                              t.ValuesGrid.Rows.Add("RAW", "\s0x41\r", "Send")
+                                              t.ValuesGrid.Rows.Add("ATMY", "0077", "Send")
+                                              Return t
+                                          End Function)
+        Dim click = Sub(row As Integer) OnUi(Sub() GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(table.ValuesGrid, {New DataGridViewCellEventArgs(2, row)}))
+        click(0)
+        click(1)
+        Assert.True(Heard("01 41 0D 41 54 4D 59 20 30 30 37 37 0D "))
+        Assert.Equal(Drawing.Color.LightSkyBlue, OnUi(Function() table.ValuesGrid.Rows(0).Cells(0).Style.BackColor))
+        OnUi(Sub() table.WhiteButton.PerformClick())
+        Assert.Equal(Drawing.Color.White, OnUi(Function() table.ValuesGrid.Rows(0).Cells(0).Style.BackColor))
+        OnUi(Sub()
+                 table.BUT_Save.PerformClick()
+                 table.Close()
+             End Sub)
+        Dim again As DefaultValues = OnUi(Function()
+                                              Dim t As DefaultValues = Global.WindowsApplication1.My.MyProject.Forms.DefaultValues
+                                              t.Show()
+                                              Return t
+                                          End Function)
+        Assert.Equal("ATMY", OnUi(Function() again.ValuesGrid.Rows(1).Cells(0).Value))
+        Assert.Equal("0077", OnUi(Function() again.ValuesGrid.Rows(1).Cells(1).Value))
+        OnUi(Sub() again.Close())
+        IO.File.Delete(again.GricValFname)
+        Harness.Disconnect()
+    End Sub
+
+    <Fact>
+    Public Sub OffIsSentOnALocatorModel()
+        Harness.Radio.Model = "RV-M7-PL"
+        Try
+            Assert.True(Harness.Discover())
+            Assert.True(OnUi(Function() M().OFFbutton.Visible Or M().Interaction.SelectedTab.Name <> "PLtab"))
+            OnUi(Sub() M().OFFbutton.PerformClick())
+            Assert.True(Heard("> OFF"))
+            Assert.Equal(CInt(MACHINESTATES.POWERINGDOWN), OnUi(Function() CurrentOperation))
+        Finally
+            Harness.Radio.Model = "RV-M7"
+            Harness.Disconnect()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub BandScopeSweepsLogsAndRestoresTheFrequency()
+        Discover()
+        OnUi(Sub() M().BeginInvoke(New Action(Sub() M().BandScopeButton.PerformClick())))
+        Harness.Answer("OK")
+        Dim log As String = OnUi(Function() LogFilePath & LogFileName).Replace("\", "/")
+        If IO.File.Exists(log) Then IO.File.Delete(log)
+        Dim scope As Spectrum = OnUi(Function() Global.WindowsApplication1.My.MyProject.Forms.Spectrum)
+        OnUi(Sub()
+                 scope.CenterFreq.Text = "451.000"
+                 scope.DiskLogCheck.Checked = True
+                 scope.Button1.PerformClick()
+             End Sub)
+        Assert.True(WaitFor(Function() IO.File.Exists(log) AndAlso IO.File.ReadAllLines(log).Select(Function(l) l.Split(","c)(1).Trim).Distinct.Count = 7, 60))
+        OnUi(Sub() scope.Button1.PerformClick())
+        ' Each line: time, point, frequency, level. The point at 451.000 MHz is the strongest.
+        Dim best = IO.File.ReadAllLines(log).Select(Function(l) l.Split(","c)).OrderByDescending(Function(f) Val(f(3))).First
+        Assert.Equal("4", best(1).Trim)
+        OnUi(Sub() scope.ExitButton.PerformClick())
+        Assert.True(Heard("> ATFR  " & OnUi(Function() M().FreqTree.Nodes(0).Nodes(0).Text)))
+        Harness.Disconnect()
+    End Sub
+End Class
