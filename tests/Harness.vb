@@ -74,6 +74,11 @@ Module Harness
                        End Function)
     End Function
 
+    ' Raises one of a control's own events, as a user's key, mouse or drop does.
+    Public Sub Raise(ByVal c As Control, ByVal name As String, ByVal e As EventArgs)
+        OnUi(Sub() GetType(Control).GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {e}))
+    End Sub
+
     Public Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
     End Function

@@ -10,11 +10,6 @@ Public Class InteractionTests
         Harness.Start()
     End Sub
 
-    ' Raises one of a control's own events, as a user's key, mouse or drop does.
-    Private Sub Raise(ByVal c As Control, ByVal name As String, ByVal e As EventArgs)
-        OnUi(Sub() GetType(Control).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {e}))
-    End Sub
-
     Private Sub Type(ByVal c As Control, ByVal text As String)
         For Each ch As Char In text
             Raise(c, "OnKeyPress", New KeyPressEventArgs(ch))

@@ -338,7 +338,8 @@ Public Class Radio
                 Return
         End Select
         Dim reply As New List(Of Byte) From {1, CByte(ctrl)}
-        reply.AddRange(Encoding.ASCII.GetBytes(src & "!" & dest & "$87"))
+        ' The addressed radio answers with its own ID, four hex digits however it was addressed.
+        reply.AddRange(Encoding.ASCII.GetBytes(src & "!" & Right("0000" & dest, 4) & "$87"))
         reply.Add(2)
         For Each c As Char In answer
             Dim v As Integer = AscW(c) And &HFF
