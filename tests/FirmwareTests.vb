@@ -57,19 +57,12 @@ Public Class FirmwareTests
 
     <Fact>
     Public Sub FirmwareBelowTheBootRevisionIsRefused()
-        Harness.Radio.Settings("ATVR") = "C30"
-        Try
-            Harness.Start()
-            Harness.Disconnect()
-            OnUi(Sub() M().DiscoverButton.PerformClick())
-            Assert.True(WaitFor(Function() ComState = csSTATE.READY4COMMAND AndAlso M().VersionBox.Text = "C30"))
+        Harness.WithRadio("RV-M7", "C30", Sub()
+            Assert.True(Harness.Discover())
             OnUi(Sub() M().BeginInvoke(New Action(Sub() M().ToolStripMenuItem5.PerformClick())))
             Assert.Contains("firmware version D40 or later", Harness.Answer("Cancel"))
             Assert.False(OnUi(Function() M().MyFirmwareUpdate.Visible))
-        Finally
-            Harness.Radio.Settings("ATVR") = "D45"
-            Harness.Disconnect()
-        End Try
+        End Sub)
     End Sub
 
     <Fact>

@@ -130,8 +130,22 @@ Module Harness
         Start()
         Disconnect()
         OnUi(Sub() M().DiscoverButton.PerformClick())
-        Return WaitFor(Function() WindowsApplication1.ComState = WindowsApplication1.csSTATE.READY4COMMAND AndAlso M().VersionBox.Text = "D45")
+        Return WaitFor(Function() WindowsApplication1.ComState = WindowsApplication1.csSTATE.READY4COMMAND AndAlso M().VersionBox.Text = Radio.Settings("ATVR"))
     End Function
+
+    ' Runs a test with the stand-in playing another model or firmware, and puts it back after.
+    Public Sub WithRadio(ByVal model As String, ByVal version As String, ByVal test As Action)
+        Start()
+        Radio.Model = model
+        Radio.Settings("ATVR") = version
+        Try
+            test()
+        Finally
+            Radio.Model = "RV-M7"
+            Radio.Settings("ATVR") = "D45"
+            Disconnect()
+        End Try
+    End Sub
 
     Public Sub Disconnect()
         If OnUi(Function() WindowsApplication1.ComState <> WindowsApplication1.csSTATE.IDLE) Then OnUi(Sub() M().DiscoverButton.PerformClick())

@@ -162,17 +162,13 @@ Public Class InteractionTests
 
     <Fact>
     Public Sub OffIsSentOnALocatorModel()
-        Harness.Radio.Model = "RV-M7-PL"
-        Try
+        Harness.WithRadio("RV-M7-PL", "D45", Sub()
             Assert.True(Harness.Discover())
             Assert.True(OnUi(Function() M().OFFbutton.Visible Or M().Interaction.SelectedTab.Name <> "PLtab"))
             OnUi(Sub() M().OFFbutton.PerformClick())
             Assert.True(Heard("> OFF"))
             Assert.Equal(CInt(MACHINESTATES.POWERINGDOWN), OnUi(Function() CurrentOperation))
-        Finally
-            Harness.Radio.Model = "RV-M7"
-            Harness.Disconnect()
-        End Try
+        End Sub)
     End Sub
 
     <Fact>

@@ -63,8 +63,7 @@ Public Class ReadWriteTests
 
     <Fact>
     Public Sub GxStoreSendsGpsModeAndTriggerMasks()
-        Harness.Radio.Model = "RV-M7-GX"
-        Try
+        Harness.WithRadio("RV-M7-GX", "D45", Sub()
             Assert.True(Harness.Discover())
             Assert.Equal("RV-M7-GX", OnUi(Function() M().ModelNumBox.Text))
             ReadAll()
@@ -82,16 +81,12 @@ Public Class ReadWriteTests
             Assert.Equal("4", Harness.Radio.Settings("TRIGEX"))
             ReadAll()
             Assert.Equal("GPS and Data", OnUi(Function() M().GPSmode.Text))
-        Finally
-            Harness.Radio.Model = "RV-M7"
-            Harness.Disconnect()
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub ShortKeyPhraseIsRefused()
-        Harness.Radio.Model = "RV-M7-GX"
-        Try
+        Harness.WithRadio("RV-M7-GX", "D45", Sub()
             Assert.True(Harness.Discover())
             OnUi(Sub()
                      M().KeyPhrase.Text = "ab"
@@ -101,20 +96,13 @@ Public Class ReadWriteTests
             OnUi(Sub() M().BeginInvoke(New Action(Sub() M().WriteButton.PerformClick())))
             Assert.Contains("Invalid Keyphrase. It must be 3-16 characters.", Harness.Answer("OK"))
             Assert.DoesNotContain("KEYPHRASE", Harness.RadioLog.ToString)
-        Finally
-            Harness.Radio.Model = "RV-M7"
-            Harness.Disconnect()
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub FirmwareBelowB16EndsTheStoreWithATSV()
-        Harness.Radio.Settings("ATVR") = "B12"
-        Try
-            Harness.Start()
-            Harness.Disconnect()
-            OnUi(Sub() M().DiscoverButton.PerformClick())
-            Assert.True(WaitFor(Function() ComState = csSTATE.READY4COMMAND AndAlso M().VersionBox.Text = "B12"))
+        Harness.WithRadio("RV-M7", "B12", Sub()
+            Assert.True(Harness.Discover())
             OnUi(Sub()
                      M().MyIDBox.Text = "0B12"
                      M().Update2.Checked = True
@@ -124,9 +112,7 @@ Public Class ReadWriteTests
             Assert.True(WaitFor(Function() Harness.RadioLog.ToString.Contains("> ATSV")))
             Assert.True(WaitFor(Function() ComState = csSTATE.IDLE))
             Assert.Equal("0B12", Harness.Radio.Settings("ATMY"))
-        Finally
-            Harness.Radio.Settings("ATVR") = "D45"
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
