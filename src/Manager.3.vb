@@ -137,6 +137,8 @@ Partial Public Class Manager
                         End If
                     End If
                 End If
+            Case "ATFR" 'RX frequency of the selected channel, kept in Hz for the band scope
+                If InStr(ParmS, ".") > 0 Then LastRXfreq = StringToDouble(ParmS) * 1000000 Else LastRXfreq = StringToDouble(ParmS)
             Case "ATSM" 'Sleep Modes
                 ' An empty or non-numeric parameter passes "0".
                 CurrentRadio.SleepModes.ChangeValue(X.ToString)

@@ -181,6 +181,7 @@ Public Class InteractionTests
         Dim scope As Spectrum = OnUi(Function() Global.WindowsApplication1.My.MyProject.Forms.Spectrum)
         OnUi(Sub()
                  scope.CenterFreq.Text = "451.000"
+                 scope.NumberOfFreq.Value = 7
                  scope.DiskLogCheck.Checked = True
                  scope.Button1.PerformClick()
              End Sub)
@@ -191,6 +192,32 @@ Public Class InteractionTests
         Assert.Equal("4", best(1).Trim)
         OnUi(Sub() scope.ExitButton.PerformClick())
         Assert.True(Heard("> ATFR  " & OnUi(Function() M().FreqTree.Nodes(0).Nodes(0).Text)))
+        Harness.Disconnect()
+    End Sub
+
+    <Fact>
+    Public Sub BandScopeChannelModeLogsEachChannelsFrequency()
+        Harness.Radio.RX(3) = 451.0
+        Discover()
+        OnUi(Sub() M().BeginInvoke(New Action(Sub() M().BandScopeButton.PerformClick())))
+        Harness.Answer("OK")
+        Dim log As String = OnUi(Function() LogFilePath & LogFileName).Replace("\", "/")
+        If IO.File.Exists(log) Then IO.File.Delete(log)
+        Dim scope As Spectrum = OnUi(Function() Global.WindowsApplication1.My.MyProject.Forms.Spectrum)
+        OnUi(Sub()
+                 scope.Channelized.Checked = True
+                 scope.DiskLogCheck.Checked = True
+                 scope.Button1.PerformClick()
+             End Sub)
+        Assert.True(WaitFor(Function() IO.File.Exists(log) AndAlso IO.File.ReadAllLines(log).Any(Function(l) l.Split(","c)(1).Trim = "3"), 60))
+        OnUi(Sub()
+                 scope.Button1.PerformClick()
+                 scope.Channelized.Checked = False
+                 scope.ExitButton.PerformClick()
+             End Sub)
+        Dim third = IO.File.ReadAllLines(log).Select(Function(l) l.Split(","c)).First(Function(f) f(1).Trim = "3")
+        Assert.Equal(451.0, Val(third(2)))
+        Assert.Equal(-60, CInt(Val(third(3))))
         Harness.Disconnect()
     End Sub
 End Class
