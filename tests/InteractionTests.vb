@@ -171,14 +171,20 @@ Public Class InteractionTests
         End Sub)
     End Sub
 
-    <Fact>
-    Public Sub BandScopeSweepsLogsAndRestoresTheFrequency()
+    ' Band Scope, confirmed, with a fresh log file whose path comes back in log.
+    Private Function OpenBandScope(ByRef log As String) As Spectrum
         Discover()
         OnUi(Sub() M().BeginInvoke(New Action(Sub() M().BandScopeButton.PerformClick())))
         Harness.Answer("OK")
-        Dim log As String = OnUi(Function() LogFilePath & LogFileName).Replace("\", "/")
+        log = OnUi(Function() LogFilePath & LogFileName).Replace("\", "/")
         If IO.File.Exists(log) Then IO.File.Delete(log)
-        Dim scope As Spectrum = OnUi(Function() Global.WindowsApplication1.My.MyProject.Forms.Spectrum)
+        Return OnUi(Function() Global.WindowsApplication1.My.MyProject.Forms.Spectrum)
+    End Function
+
+    <Fact>
+    Public Sub BandScopeSweepsLogsAndRestoresTheFrequency()
+        Dim log As String = Nothing
+        Dim scope As Spectrum = OpenBandScope(log)
         OnUi(Sub()
                  scope.CenterFreq.Text = "451.000"
                  scope.NumberOfFreq.Value = 7
@@ -198,12 +204,8 @@ Public Class InteractionTests
     <Fact>
     Public Sub BandScopeChannelModeLogsEachChannelsFrequency()
         Harness.Radio.RX(3) = 451.0
-        Discover()
-        OnUi(Sub() M().BeginInvoke(New Action(Sub() M().BandScopeButton.PerformClick())))
-        Harness.Answer("OK")
-        Dim log As String = OnUi(Function() LogFilePath & LogFileName).Replace("\", "/")
-        If IO.File.Exists(log) Then IO.File.Delete(log)
-        Dim scope As Spectrum = OnUi(Function() Global.WindowsApplication1.My.MyProject.Forms.Spectrum)
+        Dim log As String = Nothing
+        Dim scope As Spectrum = OpenBandScope(log)
         OnUi(Sub()
                  scope.Channelized.Checked = True
                  scope.DiskLogCheck.Checked = True
