@@ -57,6 +57,7 @@ Public Class FirmwareUpdate
     End Sub
 
     Private BootTimer As New Stopwatch
+    Private NextWake As Long
 
     ''' <summary>
     ''' Runs the BootStates machine, one step a tick. The radio is told ATRESET at its operating
@@ -86,14 +87,16 @@ Public Class FirmwareUpdate
                     Manager.MyCommPipe.Write("ATRESET" & vbCr)
                     ConfigureCommSettings(True)
                     BootTimer.Restart()
+                    NextWake = 0
                     BootloaderState = BootStates.WAKEBOOTLOADER
                 Case BootStates.WAKEBOOTLOADER
                     If HearTheBootloader Then
                         BootloaderState = BootStates.PUTINCOMMANDMODE
                     ElseIf BootTimer.ElapsedMilliseconds > 10000 Then
                         BootloaderState = BootStates.FAILEDWAKUP
-                    ElseIf BootTimer.ElapsedMilliseconds Mod 100 < Timer1.Interval Then
+                    ElseIf BootTimer.ElapsedMilliseconds >= NextWake Then
                         Manager.MyCommPipe.Write(vbCr)
+                        NextWake += 100
                     End If
                 Case BootStates.PUTINCOMMANDMODE
                     MyXmodem.DiscardInBuffer()
