@@ -520,9 +520,10 @@ Module Subs
             fs.ChangeValue(v)
             AddHandler cb.SelectedIndexChanged, AddressOf fs.ComboBox_SelectedIndexChanged
             cb.Tag = fs
+            Dim shown As Boolean = Not fs.Expert Or ProgramOperation = viewMODES.EXPERT
             cb.Enabled = VersionIsAtLeast(fs.MinVersion)
-            cb.Visible = Not fs.Expert Or ProgramOperation = viewMODES.EXPERT
-            Return Not fs.Expert Or ProgramOperation = viewMODES.EXPERT
+            cb.Visible = shown
+            Return shown
         Catch ex As Exception
         End Try
         Return False
