@@ -141,9 +141,10 @@ Public Class TelnetClient
         IPaddress = IPadd
         IPport = CStr(IPportNum)
 
-        ' The thread is started only once. Later calls only change the address and flags, and a
-        ' new address is used on the next reconnect.
-        If (ClientSub Is Nothing) = True Then
+        ' The thread is started again only when it has ended (an address under 4 characters ends
+        ' it). Otherwise later calls only change the address and flags, and a new address is used
+        ' on the next reconnect.
+        If (ClientSub Is Nothing) = True OrElse Not ClientSub.IsAlive Then
             Try
                 ' This is a foreground thread, so it keeps the process alive until OKtoRun is set
                 ' False.
@@ -166,7 +167,8 @@ Public Class TelnetClient
  
 
     ''' <summary>
-    ''' This only clears the flag; the task closes the socket on its next pass.
+    ''' This only clears the flag; on its next pass the task sends what is still queued, then
+    ''' closes the socket.
     ''' </summary>
     Public Sub Close()
         ' set flags to close connection
@@ -215,8 +217,8 @@ Public Class TelnetClient
         Dim BytesRead As Integer
 
         Try
-            ' An address under 4 characters ends the task without connecting. ClientSub stays set,
-            ' so ConnectTelnet will not start another task.
+            ' An address under 4 characters ends the task without connecting. ConnectTelnet starts
+            ' another task for the next address.
             If IPaddress.Length < 4 Then
                 Exit Sub
             End If
@@ -233,6 +235,18 @@ Public Class TelnetClient
                 Try
                     ' Test if OKtoConnect = false then disconnect the socket if physically connected and loop until OKtoConnect = TRUE
                     While (OKtoConnect = False) And (OKtoRun = True)
+                        ' What was queued for this connection goes out before it closes, and
+                        ' nothing is kept for the next one.
+                        SyncLock OutQ.SyncRoot
+                            Try
+                                While OutQ.Count > 0 AndAlso ClientSocket.Connected
+                                    Dim bytOut() As Byte = OutQ.Dequeue
+                                    ClientStream.Write(bytOut, 0, bytOut.Length)
+                                End While
+                            Catch ex As Exception
+                            End Try
+                            OutQ.Clear()
+                        End SyncLock
                         Try
                             If ClientSocket.Client Is Nothing = False Then
                                 If ClientSocket.Connected = True Then ClientSocket.Close()

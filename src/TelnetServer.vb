@@ -220,10 +220,11 @@ Public Class TelnetServer
 
     '=================================================================
     Public Sub Close()
-        ' Only stops connections; OKtoRun stays True so the worker thread keeps running in its
-        ' teardown loop.
+        ' Stops connections and the listener, which ends a wait in AcceptTcpClient; OKtoRun stays
+        ' True so the worker thread keeps running in its teardown loop.
         Try
             OKtoConnect = False
+            ServerSocket.Stop()
         Catch ex As Exception
         End Try
     End Sub

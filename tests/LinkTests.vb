@@ -1,4 +1,5 @@
 Imports WindowsApplication1
+Imports System.Threading
 
 ''' <summary>
 ''' Reaching the radio: Connect and Disconnect, the password box, the TCP Server method and the
@@ -54,16 +55,26 @@ Public Class LinkTests
         Assert.True(Harness.Discover())
     End Sub
 
-    <Fact>
-    Public Sub TcpServerTakesTheRadioCallingIn()
-        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim serverPort As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
+    Private Shared FreeServerPort As Integer
+
+    ' Picks TCP Server with a port that was free at the first call, as a user sets the port box.
+    Private Function UseTcpServer() As Integer
+        If FreeServerPort = 0 Then
+            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            l.Start()
+            FreeServerPort = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+            l.Stop()
+        End If
         OnUi(Sub()
                  M().ComPortList.SelectedItem = "TCP Server"
-                 M().COMbits.Value = serverPort
+                 M().COMbits.Value = FreeServerPort
              End Sub)
+        Return FreeServerPort
+    End Function
+
+    <Fact>
+    Public Sub TcpServerTakesTheRadioCallingIn()
+        Dim serverPort As Integer = UseTcpServer()
         Assert.Equal(serverPort, OnUi(Function() HostPortNumber))
         OnUi(Sub() M().DiscoverButton.PerformClick())
         Assert.True(WaitFor(Function() M().OnLineButton.Text = "Stop Server"))
@@ -76,22 +87,75 @@ Public Class LinkTests
         Harness.UseTcpClient()
     End Sub
 
-    <Fact>
-    Public Sub LinkSettingsComeBackAfterARestart()
+    ' Closes the window and opens it again, as a user ends the program and starts it again.
+    Private Sub Restart(ByVal pick As Action(Of Manager))
         Dim closing As Manager = M()
         OnUi(Sub()
-                 closing.ComPortList.SelectedItem = "TCP Server"
-                 closing.COMbits.Value = 4321
+                 pick(closing)
                  ' The program ends when its window closes; here the window's timer is stopped too.
                  closing.Close()
                  closing.Timer1.Stop()
                  HostPortNumber = 23
                  Global.WindowsApplication1.My.MyProject.Forms.Manager.Show()
              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LinkSettingsComeBackAfterARestart()
+        Restart(Sub(closing)
+                    closing.ComPortList.SelectedItem = "TCP Server"
+                    closing.COMbits.Value = 4321
+                End Sub)
         Assert.Contains("CommMode, TCPserver", IO.File.ReadAllText(Harness.ConfigFile))
         Assert.Equal("TCP Server", OnUi(Function() M().ComPortList.Text))
         Assert.Equal(4321, OnUi(Function() HostPortNumber))
         Assert.Equal(CommunicationPipe.CommunicationMethod.TCPserver, OnUi(Function() M().MyCommPipe.MyCommMethod))
+        Harness.UseTcpClient()
+    End Sub
+
+    <Fact>
+    Public Sub ACorrectedAddressConnectsAfterAnEmptyOne()
+        Restart(Sub(closing) closing.ComPortList.SelectedItem = "TCP Client")
+        Harness.UseTcpClient()
+        OnUi(Sub()
+                 HostIPaddress = ""
+                 M().DiscoverButton.PerformClick()
+             End Sub)
+        Assert.True(WaitFor(Function() ComState = csSTATE.COMOPEN_BUT_OFFLINE))
+        Harness.UseTcpClient()
+        Assert.True(Harness.Discover())
+        Harness.Disconnect()
+    End Sub
+
+    <Fact>
+    Public Sub DisconnectSendsExitBeforeTheLinkClosesEveryTime()
+        Dim start As Integer = Harness.RadioLog.ToString.Length
+        For i As Integer = 1 To 3
+            Assert.True(Harness.Discover())
+            ' Disconnect writes EXIT and the next tick closes the link; here nothing runs between.
+            OnUi(Sub()
+                     M().MyCommPipe.Write("EXIT" & vbCr)
+                     M().MyCommPipe.Close()
+                 End Sub)
+            Assert.True(WaitFor(Function() Harness.RadioLog.ToString.TrimEnd.EndsWith("Disconnected.")))
+            Assert.Matches("> EXIT\s+Disconnected\.\s*$", Harness.RadioLog.ToString.Substring(start))
+        Next
+        Assert.True(Harness.Discover())
+        ' Hex 45 58 49 54 is EXIT arriving as data on a later connection.
+        Assert.DoesNotContain("45 58 49 54", Harness.RadioLog.ToString.Substring(start))
+        Harness.Disconnect()
+    End Sub
+
+    <Fact>
+    Public Sub StopServerClosesTheListeningPort()
+        UseTcpServer()
+        OnUi(Sub() M().OnLineButton.PerformClick())
+        Assert.True(WaitFor(Function() M().OnLineButton.Text = "Stop Server"))
+        Dim port As Integer = OnUi(Function() CInt(M().MyCommPipe.MyTelnetServer.MyServerPort))
+        OnUi(Sub() M().OnLineButton.PerformClick())
+        Assert.True(WaitFor(Function() M().StatusTextTop.Text = "TCP server is closed."))
+        Thread.Sleep(500)
+        Assert.Throws(Of Net.Sockets.SocketException)(Sub() Call New Net.Sockets.TcpClient("127.0.0.1", port).Close())
         Harness.UseTcpClient()
     End Sub
 End Class
