@@ -29,7 +29,7 @@ Public Class DigitalBit
     End Sub
 End Class
 Public Class GPSparamters
-    Friend GPSmodes As WindowsApplication1.FeatureSetting
+    Public GPSmodes As WindowsApplication1.FeatureSetting
 
     Public WPTprefix As WindowsApplication1.Feature
 
@@ -71,6 +71,10 @@ Public Class GPSparamters
 
             If (NMEArate IsNot Nothing) Then
                 NMEArate.Copy(inf.NMEArate)
+            End If
+
+            If (NMEAmask IsNot Nothing) Then
+                NMEAmask.ChangeValue(inf.NMEAmask.Value)
             End If
 
             If (TXrate IsNot Nothing) Then

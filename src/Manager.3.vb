@@ -38,11 +38,12 @@ Partial Public Class Manager
             CommandVal = False
         End If
         ParmCount = 0
-        ' X is the whole value only when the parameter is fully numeric, otherwise 0. ParmCount is
-        ' the length of the text, not a count of values. Y is the digit in the first character,
-        ' for example "3 1234" gives Y = 3 and X = 0.
+        ' X is the whole value only when the parameter is fully numeric and fits an Integer (an ID
+        ' such as 7E42 reads as a number too large), otherwise 0. ParmCount is the length of the
+        ' text, not a count of values. Y is the digit in the first character, for example "3 1234"
+        ' gives Y = 3 and X = 0.
         If Len(ParmS) > 0 Then
-            If IsNumeric(ParmS) Then
+            If IsNumeric(ParmS) AndAlso Math.Abs(Val(ParmS)) <= Integer.MaxValue Then
                 X = Val(ParmS)
             Else
                 X = 0
@@ -265,14 +266,15 @@ Partial Public Class Manager
             Case "ATXR"
                 If ParmCount > 0 Then
                     If CurrentRadio.Repeater IsNot Nothing Then
-                        CurrentRadio.Repeater.Enabled = CommandVal
+                        CurrentRadio.RepeterEnabled.Value = CommandVal
                     End If
                 End If
-            ' These have no action but are listed so they do not reach Case Else.
-            Case "ATL"
+            Case "ATL" 'Front panel LEDs
+                CurrentRadio.LEDmodes.ChangeValue(X.ToString)
             Case "ATPO" 'Power Output
                 If ParmCount > 0 And X >= PowerOutputSetting.Minimum And X <= PowerOutputSetting.Maximum Then
                     PowerOutputSetting.Value = X
+                    CurrentRadio.RFpowerSetting.Value = X
                 End If
             Case "ATR3" 'Ser Timeout
                 If ParmCount > 0 Then

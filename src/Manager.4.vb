@@ -426,8 +426,9 @@ Partial Public Class Manager
                         str(3) = CurrentRadio.Crypto.MaxValue.ToString
                         str(4) = " characters."
                         ' A rejected keyphrase queues nothing more. Update7 is already cleared, so
-                        ' it must be ticked again to retry.
-                        MsgBox(String.Concat(str))
+                        ' it must be ticked again to retry. The message shows once the Store click
+                        ' has queued the other ticked groups.
+                        BeginInvoke(New Action(Sub() MsgBox(String.Concat(str))))
                     End If
                 Else
                     PutInCommandQueue("KEYPHRASE", "0")
@@ -448,7 +449,7 @@ Partial Public Class Manager
                         str(2) = "-"
                         str(3) = CurrentRadio.Crypto.MaxValue.ToString
                         str(4) = " characters."
-                        MsgBox(String.Concat(str))
+                        BeginInvoke(New Action(Sub() MsgBox(String.Concat(str))))
                     End If
                 End If
             End If

@@ -245,7 +245,7 @@ Partial Public Class Manager
 
             If Not (Rad.Repeater.TableEntries Is Nothing) Then
 
-                RepeatEnable.Checked = Rad.Repeater.Enabled
+                RepeatEnable.Checked = Rad.RepeterEnabled.Value
                 RepeatEnable.Visible = True
                 RepeatEnable.Enabled = True
                 RepeaterGrid.Enabled = True

@@ -49,6 +49,12 @@ Module Subs
         For Each FObject In FeaturesList
             If Not FObject Is Nothing Then PutInCommandQueue(FObject, "")
         Next
+        ' The trigger masks, in the order ProcessACommand needs: TRIGBITS before TRIGEX and TRIGPOL.
+        If Not CurrentRadio.GPSfeatures Is Nothing Then
+            PutInCommandQueue("TRIGBITS", "")
+            PutInCommandQueue("TRIGEX", "")
+            PutInCommandQueue("TRIGPOL", "")
+        End If
     End Sub
 
     ''' <summary>
@@ -315,6 +321,10 @@ Module Subs
                 Return False
             End If
 
+            ' The handle is made before binding: under Mono a binding added to a control that has
+            ' none pushes its value again when the handle is made, even after it was removed, so an
+            ' earlier model's value would come back into the box and the current model.
+            Dim h As IntPtr = cb.Handle
             cb.DataBindings.Add(SBbin)
             If ft.MinVersion.Trim.Length > 0 Then
                 If VersionIsAtLeast(ft.MinVersion) = False Then
@@ -486,6 +496,8 @@ Module Subs
             If fl.Value < WinObj.Minimum Or fl.Value > WinObj.Maximum Then
                 fl.Value = fl.MinValue
             End If
+            ' Made before binding, as in SetCheckboxBinFeature.
+            Dim h As IntPtr = WinObj.Handle
             WinObj.DataBindings.Add(Wbind)
             If Not fl.Expert Then
                 WinObj.Visible = True

@@ -50,16 +50,29 @@ Public Class OfflineTests
     Public Sub SetupSavedForOneModelLoadsIntoThatModel()
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath, "setup-" & Harness.Port & ".rdax")
         PickModel("RV-M7-GX")
-        OnUi(Sub() M().MyIDBox.Text = "00AB")
+        OnUi(Sub()
+                 M().MyIDBox.Text = "00AB"
+                 M().GPSmode.SelectedIndex = 5
+                 M().NMEAListBox.SetItemChecked(3, True)
+                 M().NMEAListBox.SelectedIndex = 3
+             End Sub)
         OnUi(Sub() M().BeginInvoke(New Action(Sub() M().ToolStripMenuItem3.PerformClick())))
         Assert.True(Harness.FileDialog(file, "Save"))
         Assert.True(WaitFor(Function() IO.File.Exists(file)))
+        OnUi(Sub()
+                 M().GPSmode.SelectedIndex = 0
+                 M().NMEAListBox.SetItemChecked(3, False)
+                 M().NMEAListBox.SelectedIndex = 0
+                 M().NMEAListBox.SelectedIndex = 3
+             End Sub)
         PickModel("RV-M7")
         OnUi(Sub() M().BeginInvoke(New Action(Sub() M().ToolStripMenuItem2.PerformClick())))
         Assert.True(Harness.FileDialog(file, "Open"))
         Assert.True(WaitFor(Function() M().ModelNumBox.Text = "RV-M7-GX"))
         Assert.Equal("00AB", OnUi(Function() CurrentRadio.MyID.Value))
         Assert.Equal("00AB", OnUi(Function() M().MyIDBox.Text))
+        Assert.Equal("GPS and Data", OnUi(Function() M().GPSmode.Text))
+        Assert.True(OnUi(Function() M().NMEAListBox.GetItemChecked(3)))
     End Sub
 
     <Fact>

@@ -26,16 +26,25 @@ Public Class ReadWriteTests
         Harness.Radio.Settings("ATMY") = "0ABC"
         Harness.Radio.Settings("ATBD") = "5"
         Harness.Radio.Settings("ATXR") = "1"
+        Harness.Radio.Settings("TOID") = "7E42"
+        Harness.Radio.Settings("ATPO") = "73"
+        Harness.Radio.Settings("ATL") = "1"
         Harness.Radio.RX(2) = 451.5
         Harness.Radio.Repeater(1) = "0012 00FF 0034 FFFF"
         Assert.True(Harness.Discover())
         ReadAll()
         Assert.Equal("0ABC", OnUi(Function() M().MyIDBox.Text))
+        Assert.Equal("7E42", OnUi(Function() M().TOIDbox.Text))
+        Assert.Equal(73D, OnUi(Function() M().PowerOutputSetting.Value))
+        Assert.Equal("LEDs disabled", OnUi(Function() M().LEDcombo.Text))
         Assert.Equal("38400", OnUi(Function() M().Serial1BaudList.Text))
         Assert.Equal("451.5", OnUi(Function() M().FreqTree.Nodes(1).Nodes(0).Text))
         Assert.True(OnUi(Function() M().RepeatEnable.Checked))
         Assert.Equal("0012", OnUi(Function() CurrentRadio.Repeater.TableEntries(0).FromID))
         Assert.Equal("0034", OnUi(Function() CurrentRadio.Repeater.TableEntries(0).ToID))
+        OnUi(Sub() M().Interaction.SelectedTab = M().TabPage2)
+        Assert.True(OnUi(Function() M().Visible AndAlso M().RepeatEnable.Checked))
+        Harness.Radio.Settings("TOID") = "1000"
         Harness.Disconnect()
     End Sub
 
@@ -79,23 +88,37 @@ Public Class ReadWriteTests
             Assert.Equal("7", Harness.Radio.Settings("TRIGBITS"))
             Assert.Equal("2", Harness.Radio.Settings("TRIGPOL"))
             Assert.Equal("4", Harness.Radio.Settings("TRIGEX"))
+            Harness.Radio.Settings("TRIGBITS") = "5"
+            Harness.Radio.Settings("TRIGPOL") = "4"
+            Harness.Radio.Settings("TRIGEX") = "0"
             ReadAll()
             Assert.Equal("GPS and Data", OnUi(Function() M().GPSmode.Text))
+            ' Bit 0 active high, bit 1 unused, bit 2 active low.
+            Assert.Equal({1, 0, 2}, OnUi(Function() {M().In0List, M().Trig1CLB, M().Trig2CLB}.Select(Function(l) l.CheckedIndices(0)).ToArray))
         End Sub)
     End Sub
 
     <Fact>
-    Public Sub ShortKeyPhraseIsRefused()
+    Public Sub ShortKeyPhraseIsRefusedAndTheOtherGroupsAreStored()
         Harness.WithRadio("RV-M7-GX", "D45", Sub()
             Assert.True(Harness.Discover())
+            Dim start As Integer = Harness.RadioLog.ToString.Length
             OnUi(Sub()
                      M().KeyPhrase.Text = "ab"
                      M().Update7.Checked = True
+                     M().Update8.Checked = True
+                     M().Update9.Checked = True
                  End Sub)
             Assert.True(WaitFor(Function() M().WriteButton.Enabled))
             OnUi(Sub() M().BeginInvoke(New Action(Sub() M().WriteButton.PerformClick())))
+            ' The message is read before it is answered, as a user does.
+            Threading.Thread.Sleep(1000)
             Assert.Contains("Invalid Keyphrase. It must be 3-16 characters.", Harness.Answer("OK"))
-            Assert.DoesNotContain("KEYPHRASE", Harness.RadioLog.ToString)
+            Assert.True(WaitFor(Function() M().StatusTextTop.Text = "Radio write was successful."))
+            Dim sent As String = Harness.RadioLog.ToString.Substring(start)
+            Assert.DoesNotContain("KEYPHRASE", sent)
+            Assert.Contains("> TRIGBITS", sent)
+            Assert.Contains("> ATXR", sent)
         End Sub)
     End Sub
 
