@@ -437,6 +437,8 @@ Partial Public Class Manager
                     modulation.Value = X
                 End If
                 modulation.Enabled = True
+            Case "ATRT" 'Radio type
+                RadioTypeBox.Text = ParmS
             Case "ATRA"
                 If ParmCount > 0 Then
                     CarrierDetectThreshold.Value = X

@@ -708,7 +708,7 @@ Partial Public Class Manager
         TestChannel.Minimum = ChannelNumber.Minimum
         TestChannel.Maximum = ChannelNumber.Maximum
         Dim chnum As Integer = System.Convert.ToInt32(TestChannel.Value)
-        If chnum >= FreqTree.Nodes.Count Then Exit Sub
+        If chnum > FreqTree.Nodes.Count Then Exit Sub
 
         If FreqTree.Nodes.Count >= chnum Then
             ' These labels show the node text that BuildFreqTree wrote, not a value read from the

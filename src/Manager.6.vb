@@ -96,7 +96,11 @@ Partial Public Class Manager
     End Sub
 
     Private Sub CarrierDetectThreshold_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CarrierDetectThreshold.ValueChanged
-
+        TerminalWindow.Text = ""
+        If CarrierDetectThreshold.Enabled And CarrierDetectThreshold.Focused And MyCommPipe.Connected And ConnectedInCommandMode And ComState = csSTATE.READY4COMMAND Then
+            PutInCommandQueue("ATRA", CarrierDetectThreshold.Value)
+            ChangesSaved = False
+        End If
     End Sub
 
     Public Sub NoFactorySettings()
@@ -164,8 +168,10 @@ Partial Public Class Manager
         Dim CN As Integer = ChannelNumber.Value
         If ConnectedInCommandMode Then
             Try
-                ' The frequency comes from the same tree entry BandScopeButton_Click uses, trimmed
-                ' and ended with a carriage return.
+                ' The channel the sweep may have left is selected again, then its frequency comes
+                ' from the same tree entry BandScopeButton_Click uses, trimmed and ended with a
+                ' carriage return.
+                PutInCommandQueue("ATHP", CN.ToString)
                 PutInCommandQueue("ATFR ", Trim(FreqTree.Nodes(CN - 1).Nodes(0).Text) & vbCr)
             Catch ex As Exception
                 MsgBox("Error. Could not restore radio's receive frequency. Please check it.")

@@ -304,6 +304,7 @@ Partial Public Class Manager
                 ' Boot method and current version are set before the file is chosen and read.
                 MyFirmwareUpdate.TargetBootMethod = CurrentRadio.BootLoader
                 MyFirmwareUpdate.TargetFirmwareVer = CurrentRadio.FirmwareVersion.Value
+                MyFirmwareUpdate.InitializeForms()
                 MyFirmwareUpdate.GetFileName()
                 MyFirmwareUpdate.ReadBinFromFile()
             End If

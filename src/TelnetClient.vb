@@ -95,10 +95,10 @@ Public Class TelnetClient
     End Function
 
     Public Function Write(ByRef s As String) As Boolean
-        ' add s encoded to System.Text as bytes to OutQ for transmit
+        ' add s encoded in code page 1252, as the COM port writes it, as bytes to OutQ for transmit
 
         Try
-            Dim b() As Byte = System.Text.Encoding.UTF8.GetBytes(s)
+            Dim b() As Byte = System.Text.Encoding.GetEncoding(1252).GetBytes(s)
             ' OutQ is locked because the task dequeues from it on its own thread.
             SyncLock OutQ.SyncRoot
                 OutQ.Enqueue(b)

@@ -107,7 +107,8 @@ Public Class TelnetServer
     Public Function Write(ByRef s As String) As Boolean
         Dim b() As Byte
         Try
-            b = Encoding.UTF8.GetBytes(s)
+            ' Code page 1252, as the COM port writes text.
+            b = Encoding.GetEncoding(1252).GetBytes(s)
             SyncLock OutQ.SyncRoot
                 OutQ.Enqueue(b)
             End SyncLock

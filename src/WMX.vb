@@ -659,7 +659,8 @@ Public Class WMX
                 Loop
                 SerialViewer.Refresh()
 
-                Manager.MyCommPipe.Write(SendWMX)
+                ' Only the frame, up to and including its EOT, goes out.
+                Manager.MyCommPipe.Write(New String(SendWMX, 0, I))
 
             End If
         Catch ex As Exception
@@ -878,7 +879,7 @@ Public Class WMX
                         I += 1
                     Loop
                     SerialViewer.Refresh()
-                    Manager.MyCommPipe.Write(SendWMX)
+                    Manager.MyCommPipe.Write(New String(SendWMX, 0, I))
                     AutoSendStatus.Text = "WMX to " & CurrentAutoID
                 Else
                     AutoSendStatus.Text = "Off-Line. Cannot send."

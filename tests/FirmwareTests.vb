@@ -32,6 +32,8 @@ Public Class FirmwareTests
     Public Sub UpdateSendsTheFileThroughTheBootloader()
         Dim file As String = FirmwareFile(3000)
         Dim form As FirmwareUpdate = OpenUpdate(file)
+        Assert.Equal("D45", OnUi(Function() form.CurrentRev.Text))
+        Assert.Equal("BOOT_2012", OnUi(Function() form.BootloadTypeBox.Text))
         Harness.Radio.Received = Nothing
         OnUi(Sub() form.Button3.PerformClick())
         Assert.True(WaitFor(Function() Harness.Radio.Received IsNot Nothing, 60))

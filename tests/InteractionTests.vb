@@ -110,6 +110,7 @@ Public Class InteractionTests
 
     <Fact>
     Public Sub FactoryFunctionsSendTheirCommands()
+        Harness.Radio.Settings("ATRT") = "7"
         Discover()
         OnUi(Sub()
                  M().FactoryBox.Visible = True
@@ -123,6 +124,15 @@ Public Class InteractionTests
         Assert.True(Heard("> ATRA"))
         Assert.True(Heard("> ATFX 5"))
         Assert.True(WaitFor(Function() M().CarrierDetectThreshold.Enabled AndAlso M().CarrierDetectThreshold.Value = -110))
+        Assert.Equal("7", OnUi(Function() M().RadioTypeBox.Text))
+        ' A value typed into the Carr det spinner goes to the radio.
+        OnUi(Sub() M().CarrierDetectThreshold.Focus())
+        Assert.True(WaitFor(Function() M().CarrierDetectThreshold.Focused AndAlso ComState = csSTATE.READY4COMMAND))
+        OnUi(Sub() M().CarrierDetectThreshold.Value = -90)
+        Assert.True(Heard("> ATRA -90"))
+        ' The last channel's test frequencies.
+        OnUi(Sub() M().TestChannel.Value = 6)
+        Assert.Equal("RX  " & OnUi(Function() M().FreqTree.Nodes(5).Nodes(0).Text), OnUi(Function() M().RXfreq.Text))
         Harness.Disconnect()
     End Sub
 
@@ -204,21 +214,29 @@ Public Class InteractionTests
     End Sub
 
     <Fact>
-    Public Sub BandScopeChannelModeLogsEachChannelsFrequency()
+    Public Sub BandScopeChannelModeLogsEachChannelsFrequencyAndExitLeavesThemAsTheyWere()
         Harness.Radio.RX(3) = 451.0
         Dim log As String = Nothing
         Dim scope As Spectrum = OpenBandScope(log)
+        ' The channels as read from the radio, and as the radio holds them.
+        OnUi(Sub() M().ReadButton.PerformClick())
+        Assert.True(WaitFor(Function() M().StatusTextTop.Text.StartsWith("Radio Read"), 30))
+        Dim before As String = String.Join(" ", Harness.Radio.RX) & Harness.Radio.Settings("ATHP")
         OnUi(Sub()
                  scope.Channelized.Checked = True
                  scope.DiskLogCheck.Checked = True
                  scope.Button1.PerformClick()
              End Sub)
         Assert.True(WaitFor(Function() IO.File.Exists(log) AndAlso IO.File.ReadAllLines(log).Any(Function(l) l.Split(","c)(1).Trim = "3"), 60))
+        Dim heard As Integer = Harness.RadioLog.ToString.Length
         OnUi(Sub()
                  scope.Button1.PerformClick()
                  scope.Channelized.Checked = False
                  scope.ExitButton.PerformClick()
              End Sub)
+        Assert.True(WaitFor(Function() Harness.RadioLog.ToString.Substring(heard).Contains("> ATFR ")))
+        Threading.Thread.Sleep(300)
+        Assert.Equal(before, String.Join(" ", Harness.Radio.RX) & Harness.Radio.Settings("ATHP"))
         Dim third = IO.File.ReadAllLines(log).Select(Function(l) l.Split(","c)).First(Function(f) f(1).Trim = "3")
         Assert.Equal(451.0, Val(third(2)))
         Assert.Equal(-60, CInt(Val(third(3))))

@@ -40,6 +40,9 @@ Public Class WmxTests
              End Sub)
         Assert.True(WaitFor(Function() Rows(w).Count = 1))
         Assert.Contains("WMX frame 40 to 0005 from 0: hi" & vbCr & "there", Harness.RadioLog.ToString)
+        ' The CR goes out escaped as the two bytes FF F2, and nothing follows the EOT.
+        Assert.Contains("68 69 FF F2 74 68 65 72 65 10 03 04 " & Environment.NewLine & "WMX frame", Harness.RadioLog.ToString)
+        Assert.DoesNotContain("00 00 ", Harness.RadioLog.ToString)
         Assert.Equal("0005|-87|66|hi" & vbCr & "there", Rows(w)(0))
         OnUi(Sub()
                  w.FrameFormat.SelectedIndex = 1

@@ -300,15 +300,15 @@ Public Class Radio
     End Sub
 
     ' WMX frames from the program: SOH ctrl dest ! src " [seq] # group STX data DLE ETX EOT, with
-    ' FF, 03, 04 and 0D in the data sent as FF then FF less the byte. The program writes its text
-    ' as UTF-8, so the bytes are read back through it. A data frame (40) is answered with a data
-    ' frame (42) from the addressed radio, a command frame (44) with a response (45) holding the
-    ' value of that command in this radio's table.
+    ' FF, 03, 04 and 0D in the data sent as FF then FF less the byte, each byte read as the
+    ' character of that code. A data frame (40) is answered with a data frame (42) from the
+    ' addressed radio, a command frame (44) with a response (45) holding the value of that command
+    ' in this radio's table.
     Private Sub TakeFrameByte(ByVal b As Byte)
         If Frame.Count = 0 And b <> 1 Then Return
         Frame.Add(b)
         If b <> 4 Then Return
-        Dim text As String = Encoding.UTF8.GetString(Frame.ToArray)
+        Dim text As String = Encoding.GetEncoding(28591).GetString(Frame.ToArray)
         Frame.Clear()
         Dim sot As Integer = text.IndexOf(ChrW(2))
         Dim bang As Integer = text.IndexOf("!"c)
