@@ -73,7 +73,7 @@ Public Class GPSparamters
                 NMEArate.Copy(inf.NMEArate)
             End If
 
-            If (NMEAmask IsNot Nothing) Then
+            If (NMEAmask IsNot Nothing) AndAlso (inf.NMEAmask IsNot Nothing) Then
                 NMEAmask.ChangeValue(inf.NMEAmask.Value)
             End If
 
