@@ -100,19 +100,14 @@ Partial Public Class Manager
 
         '*********************************************************************************
         'BASIC fields
-        InitializeHexTextBox(MyIDBox, Rad.MyID)
-        ' The label follows the box, so InitializeHexTextBox must run first to set the box's
-        ' visibility.
-        MYIDlabel.Visible = MyIDBox.Visible
+        ' The label's visibility comes from the return value of the initializer.
+        MYIDlabel.Visible = InitializeHexTextBox(MyIDBox, Rad.MyID)
 
-        InitializeHexTextBox(TOIDbox, Rad.TOID)
-        TOIDlabel.Visible = TOIDbox.Visible
+        TOIDlabel.Visible = InitializeHexTextBox(TOIDbox, Rad.TOID)
 
-        InitializeHexTextBox(AddrMask, Rad.IDMask)
-        AddrMaskLabel.Visible = AddrMask.Visible
+        AddrMaskLabel.Visible = InitializeHexTextBox(AddrMask, Rad.IDMask)
 
-        InitializeHexTextBox(ListenAddr, Rad.ListenID)
-        ListenIDlabel.Visible = ListenAddr.Visible
+        ListenIDlabel.Visible = InitializeHexTextBox(ListenAddr, Rad.ListenID)
 
 
         'Advanced Group

@@ -38,17 +38,20 @@ Partial Public Class Manager
 
         End Try
     End Sub
+    Private Sub FreqTree_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles FreqTree.NodeMouseClick
+        ' A right click selects its node too, so the node's menu acts on the node clicked.
+        If e.Button = MouseButtons.Right Then FreqTree.SelectedNode = e.Node
+    End Sub
     Private Sub FreqCMS_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
         Try
             Dim tmpTree As TreeView = FreqTree
             Dim tmpCMenuStrip As System.Windows.Forms.ContextMenuStrip = e.ClickedItem.GetCurrentParent()
             Dim tmpString As String = e.ClickedItem.Text
-            ' Acts only on child index 2, the bandwidth node. It writes the single uppercase
-            ' letter that ReadFreqTree reads back, so "Narrow" is stored as "N".
-            If CurrentChannelNodeClicked = 2 And tmpString.Count > 0 And CurrentChannelBranchClicked < tmpTree.Nodes.Count Then
+            ' Acts on child index 0 or 1, the RX or TX node, and opens it for editing as a second
+            ' click does, so FreqTree_AfterLabelEdit takes the typed frequency.
+            If CurrentChannelNodeClicked < 2 And tmpString.Count > 0 And CurrentChannelBranchClicked < tmpTree.Nodes.Count Then
                 If CurrentChannelNodeClicked < tmpTree.Nodes.Item(CurrentChannelBranchClicked).Nodes.Count Then
-                    Dim p = CChar(Strings.Left(tmpString, 1).ToUpper)
-                    tmpTree.Nodes.Item(CurrentChannelBranchClicked).Nodes.Item(CurrentChannelNodeClicked).Text = p
+                    tmpTree.Nodes.Item(CurrentChannelBranchClicked).Nodes.Item(CurrentChannelNodeClicked).BeginEdit()
                 End If
             End If
 

@@ -569,7 +569,7 @@ Module Subs
         End Try
     End Sub
 
-    Public Sub InitializeHexTextBox(ByRef mtb As System.Windows.Forms.MaskedTextBox, ByRef fl As HexSetting)
+    Public Function InitializeHexTextBox(ByRef mtb As System.Windows.Forms.MaskedTextBox, ByRef fl As HexSetting) As Boolean
         Try
             mtb.DataBindings.Clear()
             If Not fl Is Nothing Then
@@ -591,15 +591,17 @@ Module Subs
                 End If
                 If fl.Expert Then
                     mtb.Visible = (ProgramOperation = viewMODES.EXPERT)
+                    Return (ProgramOperation = viewMODES.EXPERT)
                 Else
                     mtb.Visible = True
+                    Return True
                 End If
             Else
                 mtb.Visible = False
             End If
         Catch ex As Exception
         End Try
-    End Sub
+    End Function
 
     Public Sub InitializeTextBox(ByRef mtb As System.Windows.Forms.TextBox, ByRef fl As Feature)
         Try

@@ -37,6 +37,45 @@ Public Class OfflineTests
     End Sub
 
     <Fact>
+    Public Sub IdLabelsShowAfterARebuildOnAnotherTab()
+        PickModel("RV-M7")
+        OnUi(Sub() M().Interaction.SelectedTab = M().TabPage2)
+        PickModel("RV-M7-PT")
+        OnUi(Sub() M().Interaction.SelectedTab = M().TabPage1)
+        Assert.True(OnUi(Function() M().MYIDlabel.Visible And M().TOIDlabel.Visible And M().ListenIDlabel.Visible))
+        OnUi(Sub() M().Interaction.SelectedTab = M().TabPage2)
+        OnUi(Sub() M().Button5.PerformClick())
+        OnUi(Sub() M().Interaction.SelectedTab = M().TabPage1)
+        Assert.True(OnUi(Function() M().MYIDlabel.Visible And M().TOIDlabel.Visible And M().ListenIDlabel.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub EnterFrequencyEditsTheRightClickedNode()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath, "freq-" & Harness.Port & ".rdax")
+        PickModel("RV-M7-PT")
+        Dim rx As TreeNode = OnUi(Function() M().FreqTree.Nodes(1).Nodes(0))
+        OnUi(Sub()
+                 M().FreqTree.SelectedNode = M().FreqTree.Nodes(0).Nodes(1)
+                 rx.EnsureVisible()
+             End Sub)
+        Dim at = OnUi(Function() rx.Bounds)
+        Raise(M().FreqTree, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, at.X + 2, at.Y + 2, 0))
+        Raise(M().FreqTree, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, at.X + 2, at.Y + 2, 0))
+        OnUi(Sub() GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(rx.ContextMenuStrip, {New ToolStripItemClickedEventArgs(rx.ContextMenuStrip.Items(0))}))
+        Assert.True(OnUi(Function() rx.IsEditing))
+        ' Mono keeps the label's edit box out of the tree's Controls.
+        OnUi(Sub()
+                 CType(GetType(TreeView).GetField("edit_text_box", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(M().FreqTree), TextBox).Text = "149.125"
+                 rx.EndEdit(False)
+             End Sub)
+        OnUi(Sub() M().BeginInvoke(New Action(Sub() M().ToolStripMenuItem3.PerformClick())))
+        Assert.True(Harness.FileDialog(file, "Save"))
+        Assert.True(WaitFor(Function() IO.File.Exists(file)))
+        Dim rxs = Text.RegularExpressions.Regex.Matches(IO.File.ReadAllText(file), "<RXfreq>([^<]*)</RXfreq>")
+        Assert.Equal("149.125", rxs(1).Groups(1).Value)
+    End Sub
+
+    <Fact>
     Public Sub DropDownShowsTheValueAndWritesTheChoiceBack()
         PickModel("RV-M7")
         OnUi(Sub() M().Serial1BaudList.SelectedIndex = 5)
