@@ -75,11 +75,10 @@ Public Module Communications
         Try
           Dim c As Byte = SomeNewBytes(x)
           OneChar = Convert.ToChar(SomeNewBytes(x))
+          CharValue = Asc(OneChar)
 
           'sends the character to our WMX window
           WMX.InputWMXchars(c)
-
-          CharValue = Asc(OneChar)
 
           'number of characters in from Manager.  this avoids Threads coming back for this value
           NewComms.TotalBytes += 1
@@ -129,9 +128,14 @@ Public Module Communications
             End If
           ' This case must stay ahead of Case Is > 13, which would otherwise take the colon. A
           ' password prompt has no return after it, so it is detected here, in any case, as soon
-          ' as the colon arrives.
+          ' as the colon arrives. Like any printable character, it opens the first line or the
+          ' next one after a return.
           Case 58 'colon, may be the end of a password prompt
             NewText &= OneChar
+            If NewComms.TotalLines = 0 Or (NewComms.GotEOL And NewComms.TotalLines < Lines.GetUpperBound(0)) Then
+              NewComms.TotalLines += 1
+              Lines(NewComms.TotalLines) = ""
+            End If
             NewComms.GotEOL = False
             If Lines(NewComms.TotalLines).Length < 200 Then
               Lines(NewComms.TotalLines) = Lines(NewComms.TotalLines) & OneChar
@@ -161,7 +165,7 @@ Public Module Communications
             'line feeds are ignored
           Case 8 'backspace
             ' Only the line buffer is edited; InputBytes keeps the erased character.
-            If Lines(NewComms.TotalLines).Length > 0 Then Lines(NewComms.TotalLines) = Lines(NewComms.TotalLines).Remove(Lines(NewComms.TotalLines).Length - 1, 1)
+            If NewComms.TotalLines > 0 AndAlso Lines(NewComms.TotalLines).Length > 0 Then Lines(NewComms.TotalLines) = Lines(NewComms.TotalLines).Remove(Lines(NewComms.TotalLines).Length - 1, 1)
         End Select
       Next
 

@@ -25,9 +25,9 @@ Public Class DefaultValues
                         Next
 
                         ValuesGrid.Rows.Clear()
-                        ' This stops at 100 rows. A RowNumber past the last row makes Rows()
-                        ' throw, and the inner Catch then skips all remaining entries.
-                        Do While ValuesGrid.Rows.Count - 1 < MaxRowNumber And ValuesGrid.Rows.Count < 100
+                        ' Rows are added up to the highest saved RowNumber, so every entry has its
+                        ' row.
+                        Do While ValuesGrid.Rows.Count - 1 < MaxRowNumber
                             ValuesGrid.Rows.Add()
                         Loop
 
@@ -183,6 +183,7 @@ Public Class DefaultValues
         Try
             oXML.SaveToXML(GricValFname, MyCommands, MyCommands.GetType)
         Catch ex As Exception
+            MsgBox("The table could not be saved." & vbCr & ex.Message)
 
         End Try
 

@@ -116,9 +116,10 @@ Public Class FileTransmit
 
 
     Private Sub SendFile()
+        Dim sr As StreamReader = Nothing
 
         Try
-            Dim sr As StreamReader = New StreamReader(Me.File)
+            sr = New StreamReader(Me.File)
             Dim line As String = ""
             Dim buffer(8192) As Char
 
@@ -169,14 +170,18 @@ Public Class FileTransmit
 
             sr.Close()
 
-        Catch
-
+        Catch ex As Exception
+            ' A failed read or send ends the transfer part way, and the user is told.
+            MsgBox("The file could not be sent." & vbCr & ex.Message)
         Finally
+            ' The file is closed and the run flag cleared before the Send button comes back, so a
+            ' new transfer started from it keeps its flag.
+            If sr IsNot Nothing Then sr.Close()
+            ShouldRun = False
             ' This restores the Send button whether the transfer finished, was cancelled or threw.
             UIShowSend()
 
         End Try
-        ShouldRun = False
     End Sub
 
 End Class

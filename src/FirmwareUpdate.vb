@@ -242,15 +242,18 @@ Public Class FirmwareUpdate
                 DirectoryName = Environment.GetFolderPath(Environment.SpecialFolder.Desktop).ToString
             End If
 
-            ' Answering No to the model warning shows the dialog again. Cancel clears the name and
-            ' leaves the loop.
+            ' Answering No to the model warning shows the dialog again. Cancel, in the dialog or the
+            ' warning, clears the name and leaves the loop.
             While fsel = False
                 OpenFileDialog1.InitialDirectory = DirectoryName
                 OpenFileDialog1.FileName = ""
                 OpenFileDialog1.DefaultExt = FirmExention
                 ' Replaces the filter set in InitializeForms.
                 OpenFileDialog1.Filter = "Product Firmware (bin)|*.bin| All Files (*.*)|*.*"
-                OpenFileDialog1.ShowDialog()
+                If OpenFileDialog1.ShowDialog() = DialogResult.Cancel Then
+                    FileNameToLoad = ""
+                    Exit Sub
+                End If
                 FileNameToLoad = OpenFileDialog1.FileName
                 If Not String.IsNullOrEmpty(OpenFileDialog1.FileName) Then
                     DirectoryName = System.IO.Path.GetDirectoryName(OpenFileDialog1.FileName)

@@ -202,6 +202,9 @@ Public Class TDMAparameters
     Public Sub Copy(ByRef tdp As TDMAparameters)
         Try
             ' Only members this object already holds are replaced by the source's members.
+            If SlotTime IsNot Nothing Then
+                SlotTime = tdp.SlotTime
+            End If
             If EpochTime IsNot Nothing Then
                 EpochTime = tdp.EpochTime
             End If

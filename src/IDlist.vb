@@ -52,9 +52,9 @@ Public Class IDlist
             ITtemp = 0
 
         End Try
-        ' Text that is empty, not a number, or 0.1 seconds or less is ignored and the previous
-        ' interval stays; "2.5" gives 2500 ms.
-        If ITtemp > 0.1 Then
+        ' Text that is empty, not a number, 0.1 seconds or less, or more seconds than the timer can
+        ' count in ms is ignored and the previous interval stays; "2.5" gives 2500 ms.
+        If ITtemp > 0.1 And ITtemp <= Integer.MaxValue / 1000 Then
             IntervalSize = ITtemp
             Timer1.Interval = IntervalSize * 1000
         End If

@@ -48,6 +48,7 @@ Public Module INIsubs
 
         Catch ex As Exception
             FileClose(2)
+            MsgBox("Manager.ini could not be saved." & vbCr & ex.Message)
         End Try
     End Sub
 
@@ -152,6 +153,8 @@ Public Module INIsubs
             FileClose(2)
 
         Catch ex As Exception
+            ' The file is closed first, so SaveConfig can open it again.
+            FileClose(2)
             Dim rsp As Integer = CInt(MsgBox("Critical Error!  Manager.ini file is corrupt or missing. Line:" + Str(LineNumber) + " " + S + vbCr + "Recreate it?", MsgBoxStyle.YesNo))
 
             If rsp = MsgBoxResult.Yes Then
@@ -250,9 +253,9 @@ Public Module INIsubs
         Dim Separator As String = ""
         If InStr(s, "=") > 0 Then Separator = "="
         If InStr(s, ",") > 0 Then Separator = ","
-        ' A colon anywhere in the line overrides commas, so a value containing ":" changes how the
-        ' whole line splits.
-        If InStr(s, ":") > 0 Then Separator = ":"   'for time strings
+        ' A colon splits only a line with no comma or "=", so a value such as a drive letter's
+        ' "C:" does not change how the line splits.
+        If InStr(s, ":") > 0 And Separator = "" Then Separator = ":"   'for time strings
         If Separator = "" Then Separator = " "
 
         ' This count never splits on colons, so with ":" as the separator the range check can
@@ -307,7 +310,7 @@ ErrHandler:
 
     End Function
     ''' <summary>
-    ''' The runtime type of rd is saved, and any failure is swallowed.
+    ''' The runtime type of rd is saved, and any failure is passed on to the caller.
     ''' </summary>
     Public Sub SaveRadioData(ByVal Fname As String, ByRef rd As TornetoModel)
         Dim XW As XMLsaver = Nothing
@@ -315,6 +318,7 @@ ErrHandler:
         Try
             XW.SaveToXML(Fname, rd, rd.GetType)
         Catch e As Exception
+            Throw
         End Try
         XW = Nothing
     End Sub

@@ -9,8 +9,9 @@ Module MainSubs
         Try
             For Each r In MyRadios
 
-                ' Case and surrounding spaces are ignored on both sides.
-                If r.ModelNumber.Value.ToUpper.Trim = modl.ToUpper.Trim Then
+                ' Case and surrounding spaces are ignored on both sides. A radio without a model
+                ' number is passed over.
+                If r.ModelNumber IsNot Nothing AndAlso r.ModelNumber.Value.ToUpper.Trim = modl.ToUpper.Trim Then
                     Return r
                 End If
             Next

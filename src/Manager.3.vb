@@ -168,8 +168,8 @@ Partial Public Class Manager
                 If X <= OTABaudList.Items.Count And ParmCount > 0 Then
                     If CurrentRadio.OTAbaud IsNot Nothing Then
                         CurrentRadio.OTAbaud.ChangeValue(X)
+                        PositionCombo(OTABaudList, CurrentRadio.OTAbaud.Descr)
                     End If
-                    PositionCombo(OTABaudList, CurrentRadio.OTAbaud.Descr)
                 End If
             Case "ATBC" 'BCL
                 If ParmCount > 0 Then
@@ -377,7 +377,7 @@ Partial Public Class Manager
             Case "TRIGEX"
                 X = HexAsciiToInt(ParmS) ' written in hex by StoreTrigSettings
                 If ParmCount > 0 Then
-                    For Ndx As Integer = 0 To CurrentRadio.GPSfeatures.TrigBits.Count
+                    For Ndx As Integer = 0 To CurrentRadio.GPSfeatures.TrigBits.Count - 1
                         ' Each set bit marks that trigger as an exception. Clear bits keep what
                         ' TRIGBITS set.
                         If ((2 ^ Ndx) And X) > 0 Then

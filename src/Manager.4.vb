@@ -8,7 +8,7 @@ Partial Public Class Manager
 
         Try
             For bit As Integer = 0 To rad.GPSfeatures.TrigBits.Count - 1
-                If bit <= TrigCLBs.Count Then
+                If bit < TrigCLBs.Count Then
                     Select Case rad.GPSfeatures.GetTrigbit(bit)
                         Case BITFUNCTION.NOTUSED
                             TrigCLBs(bit).SetItemChecked(0, True)
@@ -162,10 +162,10 @@ Partial Public Class Manager
         Try
 
             ' Letter key codes equal the uppercase ASCII codes and the top-row digit codes equal
-            ' '0'-'9', so this checks the key as a hex digit.
+            ' '0'-'9', so this checks the key as a hex digit. Backspace and Delete erase and pass.
             Dim c As Char = Convert.ToChar(e.KeyCode)
 
-            If Not "abcdefABCDEF0123456789".Contains(c) Then
+            If Not "abcdefABCDEF0123456789".Contains(c) And e.KeyCode <> Keys.Back And e.KeyCode <> Keys.Delete Then
                 e.SuppressKeyPress = True
                 Exit Sub
             End If
@@ -256,7 +256,7 @@ Partial Public Class Manager
         Catch ex As Exception
             ' Any failure while switching models falls back to the first radio.
             CurrentRadio = MyRadios(0)
-            ModelNumBox.SelectedItem = 0
+            ModelNumBox.SelectedIndex = 0
         End Try
     End Sub
     ''' <summary>

@@ -310,9 +310,9 @@ Partial Public Class Manager
         OpenFileDialog1.FileName = ManagerConfigFile
         OpenFileDialog1.Title = "Load Manager Configuration"
        
-        OpenFileDialog1.ShowDialog()
+        Dim openResult As DialogResult = OpenFileDialog1.ShowDialog()
 
-        If OpenFileDialog1.CheckFileExists = True Then INIsubs.LoadConfig(OpenFileDialog1.FileName)
+        If openResult = DialogResult.OK Then INIsubs.LoadConfig(OpenFileDialog1.FileName)
 
 
     End Sub
@@ -602,8 +602,8 @@ Partial Public Class Manager
             FreqCMS.Enabled = True
             FreqTree.CausesValidation = True
 
-            BandwidthCMS.Items.Add("Wide (12.5kHz)")
-            BandwidthCMS.Items.Add("Narrow (25kHz)")
+            BandwidthCMS.Items.Add("Wide (25kHz)")
+            BandwidthCMS.Items.Add("Narrow (12.5kHz)")
             BandwidthCMS.Enabled = True
 
         Catch ex As Exception

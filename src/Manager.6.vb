@@ -360,7 +360,7 @@ Partial Public Class Manager
         MyCommPipe.COMbaud = StringToInt(COMBaudBox.Text)
         MyCommPipe.COMstop = StopUD.Value
         MyCommPipe.COMport = ComPortList.SelectedItem
-        MyCommPipe.COMparity = ParityCombo.SelectedText
+        MyCommPipe.COMparity = ParityCombo.Text
     End Sub
 
 

@@ -431,12 +431,12 @@ Partial Public Class Manager
             TDMAsettings.Enabled = False
         End If
 
-        ' Runs after every branch above, so these four groups are always enabled when the method
-        ' returns. This includes SerialPortGroup when the model lists no COM ports.
+        ' Runs after every branch above, so these groups are always enabled when the method
+        ' returns. SerialPortGroup stays disabled when the model lists no COM ports.
         AdvancedGroup1.Enabled = True
         FreqGroup.Enabled = True
         OTAgroup.Enabled = True
-        SerialPortGroup.Enabled = True
+        If Rad.ComPorts Is Nothing OrElse Rad.ComPorts.Count > 0 Then SerialPortGroup.Enabled = True
 
         ' The band is shown only when both limits are above zero. Otherwise FreqRangeText keeps
         ' its previous text.
@@ -536,8 +536,7 @@ Partial Public Class Manager
 
 
     ''' <summary>
-    ''' The three steps run in order. An exception in any of them skips the rest and shows no
-    ''' message.
+    ''' The three steps run in order. An exception in any of them skips the rest and is shown.
     ''' </summary>
     Private Sub UpdateFirmwareToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpdateFirmwareToolStripMenuItem.Click
 
@@ -546,7 +545,7 @@ Partial Public Class Manager
             MyFirmwareUpdate.GetFileName()
             MyFirmwareUpdate.ReadBinFromFile()
         Catch ex As Exception
-
+            MsgBox("The firmware file could not be read." & vbCr & ex.Message)
         End Try
 
     End Sub

@@ -31,7 +31,6 @@ Partial Public Class Manager
                     tv.ContextMenuStrip.Visible = True
                     tv.ContextMenuStrip.Enabled = True
                     tv.ContextMenuStrip.Show()
-                    tv.ContextMenuStrip.Items.Add("123")
                 End If
             End If
         Catch ex As Exception
@@ -64,8 +63,9 @@ Partial Public Class Manager
             Dim tmpTree As TreeView = FreqTree
             Dim tmpCMenuStrip As System.Windows.Forms.ContextMenuStrip = e.ClickedItem.GetCurrentParent()
             Dim tmpString As String = e.ClickedItem.Text
-            ' Accepts any child index, so the letter goes onto whichever child was clicked.
-            If CurrentChannelNodeClicked >= 0 And tmpString.Count > 0 And CurrentChannelBranchClicked < tmpTree.Nodes.Count Then
+            ' Acts on child index 2 alone, the bandwidth node, which takes the letter; the RX and TX
+            ' nodes keep their frequencies.
+            If CurrentChannelNodeClicked = 2 And tmpString.Count > 0 And CurrentChannelBranchClicked < tmpTree.Nodes.Count Then
                 If CurrentChannelNodeClicked < tmpTree.Nodes.Item(CurrentChannelBranchClicked).Nodes.Count Then
                     Dim p = CChar(Strings.Left(tmpString, 1).ToUpper)
                     tmpTree.Nodes.Item(CurrentChannelBranchClicked).Nodes.Item(CurrentChannelNodeClicked).Text = p
@@ -199,6 +199,7 @@ Partial Public Class Manager
                 End While
             End If
         Catch ex As Exception
+            MsgBox("The radio setup could not be saved." & vbCr & ex.Message)
         End Try
     End Sub
     Public Sub UpdateRadioValues(ByRef rd As TornetoModel)

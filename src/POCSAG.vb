@@ -159,7 +159,7 @@ Public Class POCSAG
         End Select
     End Sub
 
-    Public Sub ConvertToBits(ByVal TextIn As String, ByVal BitsOut As String)
+    Public Sub ConvertToBits(ByVal TextIn As String, ByRef BitsOut As String)
         Dim Code As String
         Dim Character As String
         Dim Variable As Integer
@@ -218,7 +218,7 @@ Public Class POCSAG
             If ((FrameCount > 7) And (End_Reached = False)) Then
                 BatchCount = BatchCount + 1
                 If BatchesToSend < BatchCount Then BatchesToSend = BatchCount
-                InsertSync(BatchCount * 544)
+                InsertSync(((BatchCount - 1) * 544) + 1)
                 FrameCount = 0
                 BitLine = 0
             End If
@@ -280,14 +280,14 @@ Public Class POCSAG
             If ((FrameCount > 7) And (End_Reached = False)) Then
                 BatchCount = BatchCount + 1
                 If BatchesToSend < BatchCount Then BatchesToSend = BatchCount
-                InsertSync(BatchCount * 544)
+                InsertSync(((BatchCount - 1) * 544) + 1)
                 FrameCount = 0
                 BitLine = 0
             End If
         End While
     End Sub
 
-    Public Sub ConvertToNumeric(ByVal st As String)
+    Public Sub ConvertToNumeric(ByRef st As String)
         'Converts characters into a 4 bit numeric code to be sent to the pager
 
         Dim chrX, Scp As String

@@ -803,7 +803,6 @@ Module RadioConfigurations
             com.BaudRate.Add("7", "115200")
 
             radio.ComPorts.Add(com)
-            radio.ComPorts.Add(com)
 
             Dim baud202 As New BaudRateType
 
@@ -1053,7 +1052,6 @@ Module RadioConfigurations
             com.BaudRate.Add("7", "115200")
 
             radio.ComPorts.Add(com)
-            radio.ComPorts.Add(com)
 
             Dim baud202 As New BaudRateType
 
@@ -1291,7 +1289,6 @@ Module RadioConfigurations
             com.BaudRate.Add("6", "57600")
             com.BaudRate.Add("7", "115200")
 
-            radio.ComPorts.Add(com)
             radio.ComPorts.Add(com)
 
             Dim baud202 As New BaudRateType

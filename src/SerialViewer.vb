@@ -70,7 +70,7 @@ Public Class SerialViewer
                 'shift data
                 For i As Integer = 0 To 98 Step 1
                     DataGridViewRX.Rows(0).Cells(i).Value = DataGridViewRX.Rows(0).Cells(i + 1).Value
-                    DataGridViewRX.Rows(1).Cells(i).Style = DataGridViewRX.Rows(1).Cells(i + 1).Style
+                    DataGridViewRX.Rows(1).Cells(i).Style.BackColor = DataGridViewRX.Rows(1).Cells(i + 1).Style.BackColor
                     DataGridViewRX.Rows(1).Cells(i).Value = DataGridViewRX.Rows(1).Cells(i + 1).Value
                     DataGridViewRX.Rows(2).Cells(i).Value = DataGridViewRX.Rows(2).Cells(i + 1).Value
                 Next

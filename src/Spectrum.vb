@@ -94,10 +94,10 @@ Public Class Spectrum
         Dim P2 As New Point(MAX_RQ_WAIT, 10)
         Dim MkRect As New Rectangle(-3, 0, 6, 6)
         Dim NOF As Decimal = NumberOfFreq.Value
-        If NOF < 20 Then
-            TracePen.Width = 6
-        ElseIf NOF < 4 Then
+        If NOF < 4 Then
             TracePen.Width = 10
+        ElseIf NOF < 20 Then
+            TracePen.Width = 6
         Else
             TracePen.Width = 4
         End If
@@ -186,9 +186,14 @@ Public Class Spectrum
         Else
             ' The grid has ten columns (Width/10), so one division is Span/10.
             KHZperDiv.Text = Format(Span.Value / 10, "##0.#") & "kHz/div"
-            KHZperFreq.Text = Format(Span.Value / NumberOfFreq.Value, "##0.#") & "kHz per freq."
+            ' N points span N - 1 steps, as the sweep spaces them.
+            KHZperFreq.Text = Format(Span.Value / Math.Max(NumberOfFreq.Value - 1, 1), "##0.#") & "kHz per freq."
 
         End If
+        TracePen.Dispose()
+        GridPen.Dispose()
+        MaxPen.Dispose()
+        MarkerPen.Dispose()
     End Sub
 
     Private Sub NumericUpDown1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)

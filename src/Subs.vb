@@ -244,7 +244,7 @@ Module Subs
                 cb.Enabled = False
                 Exit Sub
             End If
-            cb.Checked = IsTrueOrOne(ft.Value)
+            cb.Checked = IsTrueOrOne(ft.Value) Xor inverted
             cb.Visible = True
             cb.Enabled = True
         Catch ex As Exception
@@ -311,7 +311,10 @@ Module Subs
             If Not inverted Then
                 SBbin = New Binding("Checked", ft, "ValueProp", False, DataSourceUpdateMode.OnPropertyChanged)
             Else
+                ' An inverted box shows and writes the opposite of the bit.
                 SBbin = New Binding("Checked", ft, "ValueProp", False, DataSourceUpdateMode.OnPropertyChanged)
+                AddHandler SBbin.Format, Sub(s As Object, ev As ConvertEventArgs) ev.Value = Not CBool(ev.Value)
+                AddHandler SBbin.Parse, Sub(s As Object, ev As ConvertEventArgs) ev.Value = Not CBool(ev.Value)
             End If
 
             If ft Is Nothing Then
@@ -716,7 +719,7 @@ Module Subs
     End Sub
 
     Public Sub FlushQueue()
-        For I As Integer = 1 To 199
+        For I As Integer = 1 To 200
             CommandQueue(I).EntryInQueue = False
             CommandQueue(I).CommandToSend = ""
             CommandQueue(I).ParameterToSend = ""
@@ -1101,9 +1104,10 @@ Module Subs
         Try
             While ival <> 0
                 Dim H As Integer = ival Mod 256
-                Dim B As SByte = H
-                ival = ival / 256
-                buf = Microsoft.VisualBasic.Hex(B) + buf
+                Dim B As Byte = H
+                ival = ival \ 256
+                ' Every byte below the leading one keeps both its digits, so 261 gives "105".
+                If ival <> 0 Then buf = Microsoft.VisualBasic.Right("0" + Microsoft.VisualBasic.Hex(B), 2) + buf Else buf = Microsoft.VisualBasic.Hex(B) + buf
             End While
         Catch ex As Exception
         End Try

@@ -55,10 +55,13 @@ Public Class TelnetClient
         ' return zero if no data in queue
 
         Try
-            If InQ.Count > 0 Then
-                b = InQ.Dequeue
-                Return b.Count
-            End If
+            ' InQ is locked because the task thread adds to it and trims it.
+            SyncLock InQ.SyncRoot
+                If InQ.Count > 0 Then
+                    b = InQ.Dequeue
+                    Return b.Count
+                End If
+            End SyncLock
         Catch ex As Exception
 
         End Try
@@ -74,8 +77,11 @@ Public Class TelnetClient
         ' return zero if no data in queue
 
         Try
-            If InQ.Count > 0 Then
-                Dim b() As Byte = InQ.Dequeue
+            Dim b() As Byte = Nothing
+            SyncLock InQ.SyncRoot
+                If InQ.Count > 0 Then b = InQ.Dequeue
+            End SyncLock
+            If b IsNot Nothing Then
 
                 If b.Count > 0 Then
                     s = System.Text.Encoding.UTF8.GetString(b, 0, b.Length)
@@ -292,51 +298,59 @@ Public Class TelnetClient
                 ' while connected - loop for all received and send data
                 While (ClientSocket.Connected = True) And (OKtoRun = True) And (OKtoConnect = True)
 
-                    ClientStream = ClientSocket.GetStream()
-                    If (ClientStream.CanWrite = True) And (ClientStream.CanRead = True) Then
-                        ' send all data from output queue - OutQ
-                        SyncLock OutQ.SyncRoot
-                            ' if there are items in the queue, send them!
-                            If OutQ Is Nothing = False Then
-                                If OutQ.Count > 0 Then
-                                    Try
-                                        ' Only one queued block is sent per pass, and each pass
-                                        ' sleeps 40 ms, so at most about 25 blocks per second go
-                                        ' out.
-                                        Dim bytOut() As Byte = OutQ.Dequeue
-                                        ClientStream.Write(bytOut, 0, bytOut.Length)
-                                        DataOut = System.Text.Encoding.UTF8.GetString(bytOut, 0, bytOut.Length) ' temp test
-                                    Catch ex As Exception
+                    ' A reset makes GetStream or the read throw; the socket is then closed, which ends
+                    ' this loop, and the outer loop connects again.
+                    Try
+                        ClientStream = ClientSocket.GetStream()
+                        If (ClientStream.CanWrite = True) And (ClientStream.CanRead = True) Then
+                            ' send all data from output queue - OutQ
+                            SyncLock OutQ.SyncRoot
+                                ' if there are items in the queue, send them!
+                                If OutQ Is Nothing = False Then
+                                    If OutQ.Count > 0 Then
                                         Try
-                                            ClientSocket.Close()
-                                            Thread.Sleep(100)
-                                        Catch ex2 As Exception
+                                            ' Only one queued block is sent per pass, and each pass
+                                            ' sleeps 40 ms, so at most about 25 blocks per second go
+                                            ' out.
+                                            Dim bytOut() As Byte = OutQ.Dequeue
+                                            ClientStream.Write(bytOut, 0, bytOut.Length)
+                                            DataOut = System.Text.Encoding.UTF8.GetString(bytOut, 0, bytOut.Length) ' temp test
+                                        Catch ex As Exception
+                                            Try
+                                                ClientSocket.Close()
+                                                Thread.Sleep(100)
+                                            Catch ex2 As Exception
+                                            End Try
                                         End Try
-                                    End Try
+                                    End If
+                                End If
+                            End SyncLock
+                        End If
+
+                        If ClientSocket.Connected Then
+                            ' read all available data from input queue - InQ
+                            If ClientSocket.Available > 0 Then
+                                ' VB array bounds are inclusive, so this holds ReceiveBufferSize + 1
+                                ' bytes, while the Read below asks for at most ReceiveBufferSize.
+                                Dim bytBuffer(ClientSocket.ReceiveBufferSize) As Byte
+                                BytesRead = ClientStream.Read(bytBuffer, 0, ClientSocket.ReceiveBufferSize)
+                                If BytesRead > 0 Then
+                                    DataIn = System.Text.Encoding.UTF8.GetString(bytBuffer) ' temp test
+                                    ' clip byte array to number of bytes actually read
+                                    ReDim Preserve bytBuffer(BytesRead - 1)
+                                    SyncLock InQ.SyncRoot
+                                        InQ.Enqueue(bytBuffer)
+                                        ' This While loop is to prevent data overflow, by reducing the incoming data to the latest picture
+                                        While InQ.Count > 20
+                                            InQ.Dequeue()
+                                        End While
+                                    End SyncLock
                                 End If
                             End If
-                        End SyncLock
-                    End If
-
-                    If ClientSocket.Connected Then
-                        ' read all available data from input queue - InQ
-                        If ClientSocket.Available > 0 Then
-                            ' VB array bounds are inclusive, so this holds ReceiveBufferSize + 1
-                            ' bytes, while the Read below asks for at most ReceiveBufferSize.
-                            Dim bytBuffer(ClientSocket.ReceiveBufferSize) As Byte
-                            BytesRead = ClientStream.Read(bytBuffer, 0, ClientSocket.ReceiveBufferSize)
-                            If BytesRead > 0 Then
-                                DataIn = System.Text.Encoding.UTF8.GetString(bytBuffer) ' temp test
-                                ' clip byte array to number of bytes actually read
-                                ReDim Preserve bytBuffer(BytesRead - 1)
-                                InQ.Enqueue(bytBuffer)
-                                ' This While loop is to prevent data overflow, by reducing the incoming data to the latest picture
-                                While InQ.Count > 20
-                                    InQ.Dequeue()
-                                End While
-                            End If
                         End If
-                    End If
+                    Catch ex As Exception
+                        ClientSocket.Close()
+                    End Try
                     ' Closing here makes Connected false, which ends the inner loop so the outer
                     ' loop builds a fresh TcpClient.
                     If ForceReconnect Then

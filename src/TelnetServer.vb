@@ -51,21 +51,24 @@ Public Class TelnetServer
     Public Function Read(ByRef b() As Byte) As Integer
         Dim buflen As Integer = 0
         Try
-            If InQ.Count > 0 Then
-                b = InQ.Dequeue()
-                buflen = b.Count
-            End If
-            While InQ.Count > 0
-                Dim bt() As Byte
-                bt = InQ.Dequeue()
-                Dim ia As Integer = b.Count
-                ' Empty chunks are skipped, so they never change the result.
-                If b.Count > 0 And bt.Count > 0 Then
-                    ReDim Preserve b(0 To b.Count + bt.Count - 1)
-                    bt.CopyTo(b, ia)
+            ' InQ is locked because the worker thread adds to it and trims it.
+            SyncLock InQ.SyncRoot
+                If InQ.Count > 0 Then
+                    b = InQ.Dequeue()
                     buflen = b.Count
                 End If
-            End While
+                While InQ.Count > 0
+                    Dim bt() As Byte
+                    bt = InQ.Dequeue()
+                    Dim ia As Integer = b.Count
+                    ' Empty chunks are skipped, so they never change the result.
+                    If b.Count > 0 And bt.Count > 0 Then
+                        ReDim Preserve b(0 To b.Count + bt.Count - 1)
+                        bt.CopyTo(b, ia)
+                        buflen = b.Count
+                    End If
+                End While
+            End SyncLock
         Catch ex As Exception
         End Try
         Return buflen
@@ -283,7 +286,8 @@ Public Class TelnetServer
                                 ServerSocket = New TcpListener(MyServerIP, MyServerPort)
                             Else
                                 ' A new listener is built on every pass, so an old stopped one is
-                                ' never reused.
+                                ' never reused. The last one is stopped first, which frees its port.
+                                ServerSocket.Stop()
                                 ServerSocket = New TcpListener(MyServerIP, MyServerPort)
                             End If
                             ' ReuseAddress is set before Start so the port can be bound again soon
@@ -380,39 +384,49 @@ Public Class TelnetServer
                         End Try
 
 
-                        If ServerClientConn.Client.Connected Then
-                            If ServerClientConn.Available > 0 Then
-                                ' If we have data , get all the data and put it into the Q For recieve.
-                                ' make the receive buffer safely big
+                        ' A reset or closed client makes the read throw; the session then ends as
+                        ' a failed send ends it, and the outer loop listens again.
+                        Try
+                            If ServerClientConn.Client.Connected Then
+                                If ServerClientConn.Available > 0 Then
+                                    ' If we have data , get all the data and put it into the Q For recieve.
+                                    ' make the receive buffer safely big
 
-                                Dim rbuf(0 To (ServerClientConn.ReceiveBufferSize)) As Byte
-                                Dim ak As Integer = ServerClientConn.Available
+                                    Dim rbuf(0 To (ServerClientConn.ReceiveBufferSize)) As Byte
+                                    Dim ak As Integer = ServerClientConn.Available
 
-                                ' Read may return fewer bytes than Available reported, so ak is
-                                ' replaced with the real count.
-                                ak = ClientStream.Read(rbuf, 0, ak)  'returns the number of bytes read.
-                                If ak > 0 Then
-                                    Dim mybuf() As Byte = rbuf.ToArray
-                                    ' Trims the copy to the bytes actually read, for example 5
-                                    ' bytes read gives upper bound 4.
-                                    ReDim Preserve mybuf(0 To ak - 1) '  upper bound = bytes read - 1
-                                    InQ.Enqueue(mybuf)
+                                    ' Read may return fewer bytes than Available reported, so ak is
+                                    ' replaced with the real count.
+                                    ak = ClientStream.Read(rbuf, 0, ak)  'returns the number of bytes read.
+                                    If ak > 0 Then
+                                        Dim mybuf() As Byte = rbuf.ToArray
+                                        ' Trims the copy to the bytes actually read, for example 5
+                                        ' bytes read gives upper bound 4.
+                                        ReDim Preserve mybuf(0 To ak - 1) '  upper bound = bytes read - 1
+                                        SyncLock InQ.SyncRoot
+                                            InQ.Enqueue(mybuf)
+                                        End SyncLock
+                                    End If
+                                    ' Only the newest 20 chunks are kept, so unread input is dropped
+                                    ' from the oldest end.
+                                    SyncLock InQ.SyncRoot
+                                        While (InQ.Count > 20)
+                                            InQ.Dequeue()
+                                        End While
+                                    End SyncLock
+
+                                Else    'no data waitng NOW
+                                    ' No data waiting on socket for us.
                                 End If
-                                ' Only the newest 20 chunks are kept, so unread input is dropped
-                                ' from the oldest end.
-                                While (InQ.Count > 20)
-                                    InQ.Dequeue()
-                                End While
-
-                            Else    'no data waitng NOW
-                                ' No data waiting on socket for us.
+                            Else
+                                ' The client socket is no longer connected, so the loop ends on its
+                                ' next check.
+                                mycnt = mycnt
+                                Thread.Sleep(40)
                             End If
-                        Else
-                            ' The client socket is no longer connected, so the loop ends on its
-                            ' next check.
-                            mycnt = mycnt
-                            Thread.Sleep(40)
-                        End If
+                        Catch ex As Exception
+                            ServerClientConn.Close()
+                        End Try
 
                         ' Debug
                         If ForceReconnect Then

@@ -11,7 +11,9 @@ Public Class TerminalForm
     Private Sub TerminalForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             ' Cancelling and hiding keeps this form instance alive, so it can be shown again with
-            ' its text and count.
+            ' its text and count. Only the user's own close is turned into a hide, so the program's
+            ' exit and a Windows shutdown or log-off go through.
+            If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
             e.Cancel = True 'try to avoid exit on windows close - ALT-F4
             Me.Hide()
         Catch ex As Exception

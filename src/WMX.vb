@@ -298,9 +298,12 @@ Public Class WMX
             WMXmessage.Source = WMXmessage.Source + Convert.ToChar(SourceID(J))
         Next
         WMXmessage.Destination = ""
-        For J = 0 To 4
+        For J = 0 To 3
             WMXmessage.Destination = WMXmessage.Destination + Convert.ToChar(DestinationID(J))
         Next
+        ' The slots a shorter ID leaves unused hold nulls, which are not part of the ID.
+        WMXmessage.Source = WMXmessage.Source.TrimEnd(ChrW(0))
+        WMXmessage.Destination = WMXmessage.Destination.TrimEnd(ChrW(0))
 
         'get RSSI value
         WMXmessage.RSSI = 0
@@ -320,7 +323,7 @@ Public Class WMX
         ' second get the data bytes and get them into a string
         S = ""
         J = 0
-        For J = 0 To CShort(RxDataLength)
+        For J = 0 To CShort(RxDataLength) - 1
             S = S + Convert.ToChar(RXdataBytes(J))
         Next
         WMXmessage.DataBytes = S.ToCharArray
@@ -330,9 +333,11 @@ Public Class WMX
     Public Sub got_data(ByRef WXmsg As WMX.WMSpacket, ByRef Mssg As String) Handles Me.WMXReceived
         ' This is the event that is triggered when a complete message has arrived.
         If CB_Filter.Checked = True Then
-            Dim FirstVal As Integer = CInt(Val(FirstID.Text))
-            Dim LastVal As Integer = CInt(Val(LastID.Text))
-            If WXmsg.Source < FirstVal Or WXmsg.Source > LastVal Then
+            ' IDs are hex, as auto send counts them.
+            Dim FirstVal As Integer = Subs.HexAsciiToInt(Trim(FirstID.Text))
+            Dim LastVal As Integer = Subs.HexAsciiToInt(Trim(LastID.Text))
+            Dim SourceVal As Integer = Subs.HexAsciiToInt(Trim(WXmsg.Source))
+            If SourceVal < FirstVal Or SourceVal > LastVal Then
                 Exit Sub
             End If
         End If
@@ -526,7 +531,7 @@ Public Class WMX
             End If
             '====================================================================================
             'get the rssi
-            WMXstruc.Sequence = 0
+            WMXstruc.RSSI = 0
             Temp = ""
             If SepPos > 0 Then
                 IndexPtr = SepPos + 1
@@ -542,11 +547,12 @@ Public Class WMX
             ' Get the message to the WMX structure
             IndexPtr = SeperatorPos + 1
             TestVal = 0
+            WMXstruc.DataBytes = New Byte(EndOfDataPos) {}
             Do While IndexPtr < EndOfDataPos - SeperatorPos
-                TestChar = CByte(Mid(WMX, IndexPtr, 1))
+                TestChar = CByte(Asc(Mid(WMX, IndexPtr, 1)))
                 If TestChar = &HFF Then
                     IndexPtr += 1
-                    TestChar = CByte(Mid(WMX, IndexPtr, 1))
+                    TestChar = CByte(Asc(Mid(WMX, IndexPtr, 1)))
                     WMXstruc.DataBytes(TestVal) = &HFF - TestChar
                 Else
                     WMXstruc.DataBytes(TestVal) = TestChar

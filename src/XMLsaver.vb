@@ -28,7 +28,10 @@ Public Class XMLsaver
             x.Serialize(objWriter, obj)
             objWriter.Close()
         Catch ex As Exception
+            ' The file is closed and the failure passed on, so the caller does not take a cut
+            ' file for a saved one.
             objWriter.Close()
+            Throw
         End Try
     End Sub
 
@@ -43,6 +46,7 @@ Public Class XMLsaver
             objWriter.Close()
         Catch ex As Exception
             objWriter.Close()
+            Throw
         End Try
     End Sub
 
@@ -50,11 +54,12 @@ Public Class XMLsaver
         Dim x As System.Xml.Serialization.XmlSerializer
         Try
             x = New System.Xml.Serialization.XmlSerializer(obj.GetType)
-            Dim objReader As New StreamReader(fname)
-            ' obj is ByRef and receives a new instance. It must be non-null, since its runtime
-            ' type picks the serializer. On any failure it keeps its old value.
-            obj = x.Deserialize(objReader)
-            objReader.Close()
+            Using objReader As New StreamReader(fname)
+                ' obj is ByRef and receives a new instance. It must be non-null, since its runtime
+                ' type picks the serializer. On any failure it keeps its old value, and the file
+                ' is closed all the same.
+                obj = x.Deserialize(objReader)
+            End Using
         Catch ex As Exception
         End Try
     End Sub

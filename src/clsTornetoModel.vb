@@ -134,7 +134,7 @@ Public Class TornetoModel
         If Not rm.BusyChanLock Is Nothing And Not BusyChanLock Is Nothing Then BusyChanLock.Copy(rm.BusyChanLock)
         If Not rm.RemoteAccess Is Nothing And Not RemoteAccess Is Nothing Then RemoteAccess.Copy(rm.RemoteAccess)
 
-        If Not rm.ComPorts Is Nothing And Not ComPorts Is Nothing Then
+        If Not rm.ComPorts Is Nothing And Not ComPorts Is Nothing AndAlso rm.ComPorts.Count > 0 Then
             Dim portIndex As Integer = 0
             ' Only the first port is merged. Any further ports keep their own settings.
             Dim port = rm.ComPorts(0)
@@ -146,7 +146,8 @@ Public Class TornetoModel
                     ComPorts(0).CDOperation.Value = port.CDOperation.Value
                     ComPorts(0).Descr = port.Descr
                     ComPorts(0).Echo.Value = port.Echo.Value
-                    ComPorts(0).HardwareFlowControl.Value = port.HardwareFlowControl.Value
+                    ' A port made by the default constructor has no flow control setting.
+                    If Not port.HardwareFlowControl Is Nothing And Not ComPorts(0).HardwareFlowControl Is Nothing Then ComPorts(0).HardwareFlowControl.Value = port.HardwareFlowControl.Value
                     ComPorts(0).IOmode.Value = port.IOmode.Value
                     ComPorts(0).NumDataBits.Value = port.NumDataBits.Value
                     ComPorts(0).Parity.Value = port.Parity.Value

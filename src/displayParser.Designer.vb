@@ -104,6 +104,7 @@ Partial Class DisplayParser
         Me.ClientSize = New System.Drawing.Size(692, 365)
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.RTB_Parser)
+        Me.KeyPreview = True
         Me.Name = "DisplayParser"
         Me.Text = "Form1"
         Me.GroupBox1.ResumeLayout(False)

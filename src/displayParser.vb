@@ -168,7 +168,7 @@ Public Class DisplayParser
                     End If
 
                 ' Entered only when the byte after the terminator arrives. That byte is already in
-                ' k and counted in j, so it is listed too.
+                ' k and counted in j, so it is listed too, unless it is the SOH of the next packet.
                 Case AUX_P_STATES.FOUND_EOT
                     Count += 1
                     ' Every tenth packet clears the display first, so at most ten packets stay on
@@ -177,11 +177,16 @@ Public Class DisplayParser
                         RTB_Parser.Clear()
 
                     End If
-                    Call DisplayAUXpacket(k, j)
+                    Call DisplayAUXpacket(k, If(B = 1, j - 1, j))
                     ParseState = AUX_P_STATES.LOOK_START
                     j = 0
                     k(0) = 0
                     MessageCount.Text = Count.ToString()
+                    ' A start byte right after the terminator opens the next packet.
+                    If B = 1 Then
+                        StartFound = False
+                        ParseAUXrf(B)
+                    End If
             End Select
 
             If ParseState = AUX_P_STATES.FOUND_EOT Then
@@ -470,9 +475,10 @@ Public Class DisplayParser
 
     End Sub
 
-    Private Sub DisplayParser_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
+    Private Sub DisplayParser_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Try
-            If e.KeyChar.ToString() = "F12" Then
+            ' F12 is no character, so it is seen as a key, which the form previews.
+            If e.KeyCode = Keys.F12 Then
                 If Not paused Then
                     PauseButton.Text = "UN-PAUSE"
                     paused = True

@@ -119,7 +119,7 @@ Public Class FeatureSetting
                     End If
                 End If
                 lastSelectedItem = 0
-                For n As Integer = 0 To L.Items.Count
+                For n As Integer = 0 To L.Items.Count - 1
                     Dim S As Setting = CType(L.Items.Item(n), Setting)
                     TotalMask = S.IntegerValue()
                 Next
@@ -426,7 +426,7 @@ Public Class Feature
     Public Property BinaryOneProperty() As Boolean
         Get
             Try
-                If InStr("1TtYyOo", Value) Then Return True
+                If Len(Value) > 0 AndAlso InStr("1TtYyOo", Strings.Left(Value, 1)) > 0 Then Return True
                 Return False
             Catch ex As Exception
             End Try
@@ -446,7 +446,7 @@ Public Class Feature
     Public Property BinaryZeroProperty() As Boolean
         Get
             Try
-                If InStr("1TtYyOo", Value) Then Return False
+                If Len(Value) > 0 AndAlso InStr("1TtYyOo", Strings.Left(Value, 1)) > 0 Then Return False
                 Return True
             Catch ex As Exception
             End Try
@@ -590,6 +590,8 @@ Public Class BinMaskedSetting
             For Each f In BitList
                 If f.BitNum = bt Then
                     f.Value = V
+                    ComputeMask()
+                    UpdateCLB()
                     Return True
                 End If
             Next

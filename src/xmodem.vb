@@ -105,27 +105,32 @@ Public Class Xmodem
     End Sub
     Friend Sub NewCharIn(ByRef ch As Byte)
         Try
-            ' Bytes beyond MAX_BYTE_BUFF are dropped and not counted.
-            If (BytesIn.Count < MAX_BYTE_BUFF) Then
-                BytesIn.Add(ch)
-                TotalBytesIn += 1
-            End If
+            ' Bytes beyond MAX_BYTE_BUFF are dropped and not counted. BytesIn is locked wherever it
+            ' changes, since the port handler adds while the transfer thread takes and clears.
+            SyncLock BytesIn
+                If (BytesIn.Count < MAX_BYTE_BUFF) Then
+                    BytesIn.Add(ch)
+                    TotalBytesIn += 1
+                End If
+            End SyncLock
 
         Catch ex As Exception
         End Try
     End Sub
     Friend Function GetCharIn(ByRef c As Char) As Boolean
         Try
-            If (BytesIn.Count > 0) Then
-                ' Chr maps values above 127 through the ANSI code page. The callers only compare
-                ' results against control bytes below 128.
-                c = Chr(BytesIn(0))
-                BytesIn.RemoveAt(0)
-                Return True
-            Else
-                c = Nothing
-                Return False
-            End If
+            SyncLock BytesIn
+                If (BytesIn.Count > 0) Then
+                    ' Chr maps values above 127 through the ANSI code page. The callers only compare
+                    ' results against control bytes below 128.
+                    c = Chr(BytesIn(0))
+                    BytesIn.RemoveAt(0)
+                    Return True
+                Else
+                    c = Nothing
+                    Return False
+                End If
+            End SyncLock
         Catch ex As Exception
             c = Nothing
             Return False
@@ -135,18 +140,22 @@ Public Class Xmodem
         'This is used to wait fo the next byte (used for receiving bytes during transfer). It will wait only up to 1.5 sec
         Try
             If (BytesIn.Count > 0) Then
-                Dim b As Byte = BytesIn.Item(0)
-                BytesIn.RemoveAt(0)
-                Return b
+                SyncLock BytesIn
+                    Dim b As Byte = BytesIn.Item(0)
+                    BytesIn.RemoveAt(0)
+                    Return b
+                End SyncLock
             Else
                 Dim d As Date = Now
                 ' This is a busy wait. It returns 0 on timeout or cancel, which cannot be told
                 ' apart from a received zero byte.
                 Do While Now.Subtract(d).TotalMilliseconds < 1500 And Not CancelTransfer
                     If (BytesIn.Count > 0) Then
-                        Dim b As Byte = BytesIn.Item(0)
-                        BytesIn.RemoveAt(0)
-                        Return b
+                        SyncLock BytesIn
+                            Dim b As Byte = BytesIn.Item(0)
+                            BytesIn.RemoveAt(0)
+                            Return b
+                        End SyncLock
                     End If
                 Loop
             End If
@@ -188,7 +197,9 @@ Public Class Xmodem
     End Function
     Friend Sub DiscardInBuffer()
         Try
-            BytesIn.Clear()
+            SyncLock BytesIn
+                BytesIn.Clear()
+            End SyncLock
         Catch ex As Exception
         End Try
     End Sub
@@ -319,6 +330,10 @@ Public Class Xmodem
                         _packetno = 0
 
                     End If
+                ElseIf xbuff(1) = Not (xbuff(2)) AndAlso xbuff(1) = (_packetno + 255) Mod 256 Then
+                    ' A repeat of the last block, sent again because its ACK was lost, is
+                    ' acknowledged and not stored twice.
+                    writeByte(ACK)
                 Else
                     writeByte(NAK)
                 End If
@@ -337,7 +352,9 @@ Public Class Xmodem
             Else
                 errors += 1
                 DiscardInBuffer()
-                Me.writeByte(NAK)
+                ' Until the first block arrives, CRC mode asks again with "C", so a sender that
+                ' starts late still picks CRC.
+                Me.writeByte(If(useCRC AndAlso s.Length = 0, C_pad, NAK))
             End If
         End While
         ' Three CANs tell the sender the transfer is abandoned.
