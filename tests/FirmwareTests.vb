@@ -78,10 +78,12 @@ Public Class FirmwareTests
         Public Sender As New Xmodem
         Public Receiver As New Xmodem
         Public Spoil As Func(Of Byte(), Boolean)
+        ' Lose, when given, drops each reply byte of the receiver for which it returns True.
+        Public Lose As Func(Of Char, Boolean)
         Public Sub New()
             Sender.ChWriteFunction = Function(ByRef c As Char) Deliver(Receiver, New Byte() {CByte(AscW(c))})
             Sender.ByteArrayWriteFunction = Function(ByRef b As Byte(), ByRef sz As Integer) Deliver(Receiver, b.Take(sz).ToArray)
-            Receiver.ChWriteFunction = Function(ByRef c As Char) Deliver(Sender, New Byte() {CByte(AscW(c))})
+            Receiver.ChWriteFunction = Function(ByRef c As Char) Lose IsNot Nothing AndAlso Lose(c) OrElse Deliver(Sender, New Byte() {CByte(AscW(c))})
         End Sub
         Private Function Deliver(ByVal x As Xmodem, ByVal b As Byte()) As Boolean
             If Spoil IsNot Nothing AndAlso b.Length > 1 AndAlso Spoil(b) Then Spoil = Nothing
@@ -130,6 +132,39 @@ Public Class FirmwareTests
         Dim got As Byte() = p.Run(data)
         Assert.Equal(data, got.Take(data.Length).ToArray)
         Assert.Equal(1, p.Sender.TotalBlockErrors)
+    End Sub
+
+    <Fact>
+    Public Sub ABlockSentAgainAfterItsAckIsLostIsAcknowledged()
+        Dim data(5 * 128 - 1) As Byte
+        Call New Random(11).NextBytes(data)
+        Dim p As New Pair
+        Dim acks As Integer = 0
+        p.Lose = Function(c)
+                     If AscW(c) = 6 Then acks += 1
+                     Return AscW(c) = 6 And acks = 2
+                 End Function
+        Dim got As Byte() = p.Run(data)
+        Assert.NotNull(got)
+        Assert.Equal(6 * 128, got.Length)
+        Assert.Equal(data, got.Take(data.Length).ToArray)
+        Assert.Equal("Transfer SUCCESSFUL.", p.Sender.StatusText)
+    End Sub
+
+    <Fact>
+    Public Sub ASenderThatStartsLateStillGetsCrc()
+        Dim data(3 * 128 - 1) As Byte
+        Call New Random(13).NextBytes(data)
+        Dim p As New Pair
+        Dim got As Byte() = Nothing
+        Dim t As New Thread(Sub() got = p.Receiver.XModemReceive(True))
+        t.Start()
+        Thread.Sleep(150)
+        p.Sender.SendBytes(data, data.Length, p.Sender.ChWriteFunction, Nothing)
+        t.Join(60000)
+        Assert.NotNull(got)
+        Assert.Equal(data, got.Take(data.Length).ToArray)
+        Assert.Equal("XModem CRC", p.Sender.ProtocolText)
     End Sub
 
     <Fact>

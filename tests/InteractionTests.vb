@@ -89,7 +89,12 @@ Public Class InteractionTests
         ConnectTransparent()
         OnUi(Sub() MyTerminal.PPPbutton.PerformClick())
         Assert.True(Heard("+++ command mode" & Environment.NewLine, 5))
-        OnUi(Sub() MyTerminal.Hide())
+        ' The program's exit closes the terminal window; the user's own close only hides it.
+        For Each reason As CloseReason In {CloseReason.ApplicationExitCall, CloseReason.UserClosing}
+            Dim closing As New FormClosingEventArgs(reason, False)
+            OnUi(Sub() GetType(Form).GetMethod("OnFormClosing", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MyTerminal, {closing}))
+            Assert.Equal(reason = CloseReason.UserClosing, closing.Cancel)
+        Next
         Harness.Disconnect()
     End Sub
 
@@ -145,6 +150,10 @@ Public Class InteractionTests
                                               t.ValuesGrid.Rows.Clear()
                                               t.ValuesGrid.Rows.Add("RAW", "\s0x41\r", "Send")
                                               t.ValuesGrid.Rows.Add("ATMY", "0077", "Send")
+                                              ' A long table, past a hundred rows.
+                                              For i As Integer = 3 To 119
+                                                  t.ValuesGrid.Rows.Add("ATHP", i.ToString, "Send")
+                                              Next
                                               Return t
                                           End Function)
         Dim click = Sub(row As Integer) OnUi(Sub() GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(table.ValuesGrid, {New DataGridViewCellEventArgs(2, row)}))
@@ -165,6 +174,7 @@ Public Class InteractionTests
                                           End Function)
         Assert.Equal("ATMY", OnUi(Function() again.ValuesGrid.Rows(1).Cells(0).Value))
         Assert.Equal("0077", OnUi(Function() again.ValuesGrid.Rows(1).Cells(1).Value))
+        Assert.Equal("119", OnUi(Function() again.ValuesGrid.Rows(118).Cells(1).Value))
         OnUi(Sub() again.Close())
         IO.File.Delete(again.GricValFname)
         Harness.Disconnect()

@@ -57,19 +57,23 @@ Public Class LinkTests
 
     Private Shared FreeServerPort As Integer
 
-    ' Picks TCP Server with a port that was free at the first call, as a user sets the port box.
-    Private Function UseTcpServer() As Integer
-        If FreeServerPort = 0 Then
-            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-            l.Start()
-            FreeServerPort = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-            l.Stop()
-        End If
+    Private Shared Function FreePort() As Integer
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        FreePort = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+    End Function
+
+    ' Picks TCP Server with the given port, or one that was free at the first call, as a user sets
+    ' the port box.
+    Private Function UseTcpServer(Optional ByVal port As Integer = 0) As Integer
+        If FreeServerPort = 0 Then FreeServerPort = FreePort()
+        If port = 0 Then port = FreeServerPort
         OnUi(Sub()
                  M().ComPortList.SelectedItem = "TCP Server"
-                 M().COMbits.Value = FreeServerPort
+                 M().COMbits.Value = port
              End Sub)
-        Return FreeServerPort
+        Return port
     End Function
 
     <Fact>
@@ -96,6 +100,7 @@ Public Class LinkTests
                  closing.Close()
                  closing.Timer1.Stop()
                  HostPortNumber = 23
+                 FirmwareUpdate.DirectoryName = ""
                  Global.WindowsApplication1.My.MyProject.Forms.Manager.Show()
              End Sub)
     End Sub
@@ -105,10 +110,12 @@ Public Class LinkTests
         Restart(Sub(closing)
                     closing.ComPortList.SelectedItem = "TCP Server"
                     closing.COMbits.Value = 4321
+                    FirmwareUpdate.DirectoryName = "C:\Firmware\RV"
                 End Sub)
         Assert.Contains("CommMode, TCPserver", IO.File.ReadAllText(Harness.ConfigFile))
         Assert.Equal("TCP Server", OnUi(Function() M().ComPortList.Text))
         Assert.Equal(4321, OnUi(Function() HostPortNumber))
+        Assert.Equal("C:\Firmware\RV", OnUi(Function() FirmwareUpdate.DirectoryName))
         Assert.Equal(CommunicationPipe.CommunicationMethod.TCPserver, OnUi(Function() M().MyCommPipe.MyCommMethod))
         Harness.UseTcpClient()
     End Sub
@@ -144,6 +151,29 @@ Public Class LinkTests
         ' Hex 45 58 49 54 is EXIT arriving as data on a later connection.
         Assert.DoesNotContain("45 58 49 54", Harness.RadioLog.ToString.Substring(start))
         Harness.Disconnect()
+    End Sub
+
+    <Fact>
+    Public Sub TheServerTakesANewCallerAfterTheLastOneHungUp()
+        ' A port of its own, which the stand-in of TcpServerTakesTheRadioCallingIn does not call.
+        Dim serverPort As Integer = UseTcpServer(FreePort())
+        OnUi(Sub() M().OnLineButton.PerformClick())
+        Assert.True(WaitFor(Function() M().OnLineButton.Text = "Stop Server"))
+        Dim caller As New Net.Sockets.TcpClient("127.0.0.1", serverPort)
+        Dim callerPort As Integer = CType(caller.Client.LocalEndPoint, Net.IPEndPoint).Port
+        Assert.True(WaitFor(Function() CStr(M().MyCommPipe.MyTelnetServer.RemoteIPport) = CStr(callerPort)))
+        caller.Close()
+        ' The program learns of the hang-up when what is typed in the terminal fails to go out.
+        For Each ch As Char In "ab"
+            Raise(OnUi(Function() M().TerminalWindow), "OnKeyPress", New KeyPressEventArgs(ch))
+            Thread.Sleep(300)
+        Next
+        caller = New Net.Sockets.TcpClient("127.0.0.1", serverPort)
+        callerPort = CType(caller.Client.LocalEndPoint, Net.IPEndPoint).Port
+        Assert.True(WaitFor(Function() CStr(M().MyCommPipe.MyTelnetServer.RemoteIPport) = CStr(callerPort)))
+        caller.Close()
+        Harness.Disconnect()
+        Harness.UseTcpClient()
     End Sub
 
     <Fact>

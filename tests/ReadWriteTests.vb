@@ -123,6 +123,23 @@ Public Class ReadWriteTests
     End Sub
 
     <Fact>
+    Public Sub ALocatorsPortIsAskedForOnce()
+        Harness.WithRadio("RV-M7-PL", "D45", Sub()
+            Assert.True(Harness.Discover())
+            Dim start As Integer = Harness.RadioLog.ToString.Length
+            ReadAll()
+            Assert.Single(Harness.RadioLog.ToString.Substring(start).Split({vbCr, vbLf}, StringSplitOptions.None).Where(Function(l) l = "> ATBD"))
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TriggerMasksAreWrittenInHex()
+        Assert.Equal("C8", Subs.IntToHex(200))
+        Assert.Equal("180", Subs.IntToHex(384))
+        Assert.Equal("105", Subs.IntToHex(261))
+    End Sub
+
+    <Fact>
     Public Sub FirmwareBelowB16EndsTheStoreWithATSV()
         Harness.WithRadio("RV-M7", "B12", Sub()
             Assert.True(Harness.Discover())

@@ -93,6 +93,40 @@ Public Class WmxTests
     End Sub
 
     <Fact>
+    Public Sub TheFilterPassesTheHexIdsInItsRange()
+        Dim w As WMX = OpenWmx()
+        OnUi(Sub()
+                 w.FirstID.Text = "0001"
+                 w.LastID.Text = "000F"
+                 w.CB_Filter.Checked = True
+             End Sub)
+        For Each source As String In {"0010", "000A"}
+            Harness.Radio.SendBytes({CByte(1), CByte(&H42), CByte(AscW("0")), CByte(AscW("!"))}.Concat(Text.Encoding.ASCII.GetBytes(source)).Concat({CByte(AscW("$")), CByte(AscW("5")), CByte(2), CByte(AscW("z")), CByte(&H10), CByte(3), CByte(4)}).ToArray)
+        Next
+        Assert.True(WaitFor(Function() Rows(w).Count > 0))
+        Threading.Thread.Sleep(300)
+        Assert.Equal({"000A|-5|66|z"}, Rows(w))
+        OnUi(Sub() w.CB_Filter.Checked = False)
+        Harness.Disconnect()
+    End Sub
+
+    <Fact>
+    Public Sub TheSerialViewerKeepsEachCodesColourAsItScrolls()
+        Dim viewer As SerialViewer = OnUi(Function()
+                                              Dim v As SerialViewer = Global.WindowsApplication1.My.MyProject.Forms.SerialViewer
+                                              v.Show()
+                                              v.Button1.PerformClick()
+                                              Return v
+                                          End Function)
+        Harness.Radio.SendBytes(Enumerable.Repeat(CByte(AscW("A")), 100).Concat({CByte(5)}).ToArray)
+        Assert.True(WaitFor(Function() CStr(viewer.DataGridViewRX(99, 1).Value) = "0x5"))
+        Assert.Equal(Drawing.Color.Pink, OnUi(Function() viewer.DataGridViewRX(99, 1).Style.BackColor))
+        Assert.Equal(Drawing.Color.White, OnUi(Function() viewer.DataGridViewRX(98, 1).Style.BackColor))
+        OnUi(Sub() viewer.Hide())
+        Harness.Disconnect()
+    End Sub
+
+    <Fact>
     Public Sub DisplayParserDecodesAnAuxrfReport()
         OnUi(Sub()
                  M().ToolStripMenuItem9.PerformClick()
@@ -100,8 +134,9 @@ Public Class WmxTests
              End Sub)
         Dim p As DisplayParser = OnUi(Function() M().MyDisplayParser)
         OnUi(Sub() p.RTB_Parser.Clear())
-        Harness.Radio.SendBytes(New Byte() {1, &H31, &H41, &H45, &HB5, &H4D, &H39, 5, &H20, 4, &H20})
-        Assert.True(WaitFor(Function() p.RTB_Parser.Text.Contains("RSSI=-53")))
+        ' Two reports back to back, the second's SOH right after the first's terminator.
+        Harness.Radio.SendBytes(New Byte() {1, &H31, &H41, &H45, &HB5, &H4D, &H39, 5, &H20, 4, 1, &H31, &H41, &H45, &HAA, &H4D, &H39, 5, &H20, 4, &H20})
+        Assert.True(WaitFor(Function() p.RTB_Parser.Text.Contains("RSSI=-53") And p.RTB_Parser.Text.Contains("RSSI=-42")))
         Dim text As String = OnUi(Function() p.RTB_Parser.Text)
         Assert.Contains("Function: OTA Data Bytes", text)
         Assert.Contains("Protocol: EchoLink", text)
