@@ -398,18 +398,16 @@ Public Class TelnetServer
                                     ' Read may return fewer bytes than Available reported, so ak is
                                     ' replaced with the real count.
                                     ak = ClientStream.Read(rbuf, 0, ak)  'returns the number of bytes read.
-                                    If ak > 0 Then
-                                        Dim mybuf() As Byte = rbuf.ToArray
-                                        ' Trims the copy to the bytes actually read, for example 5
-                                        ' bytes read gives upper bound 4.
-                                        ReDim Preserve mybuf(0 To ak - 1) '  upper bound = bytes read - 1
-                                        SyncLock InQ.SyncRoot
-                                            InQ.Enqueue(mybuf)
-                                        End SyncLock
-                                    End If
-                                    ' Only the newest 20 chunks are kept, so unread input is dropped
-                                    ' from the oldest end.
                                     SyncLock InQ.SyncRoot
+                                        If ak > 0 Then
+                                            Dim mybuf() As Byte = rbuf.ToArray
+                                            ' Trims the copy to the bytes actually read, for example 5
+                                            ' bytes read gives upper bound 4.
+                                            ReDim Preserve mybuf(0 To ak - 1) '  upper bound = bytes read - 1
+                                            InQ.Enqueue(mybuf)
+                                        End If
+                                        ' Only the newest 20 chunks are kept, so unread input is dropped
+                                        ' from the oldest end.
                                         While (InQ.Count > 20)
                                             InQ.Dequeue()
                                         End While
