@@ -153,13 +153,25 @@ Public Class LinkTests
         Harness.Disconnect()
     End Sub
 
+    ' Calls the program's server, once its worker has the port open.
+    Private Function CallIn(ByVal port As Integer) As Net.Sockets.TcpClient
+        Dim sw As Stopwatch = Stopwatch.StartNew
+        Do
+            Try
+                Return New Net.Sockets.TcpClient("127.0.0.1", port)
+            Catch ex As Net.Sockets.SocketException When sw.Elapsed.TotalSeconds < 10
+                Thread.Sleep(200)
+            End Try
+        Loop
+    End Function
+
     <Fact>
     Public Sub TheServerTakesANewCallerAfterTheLastOneHungUp()
         ' A port of its own, which the stand-in of TcpServerTakesTheRadioCallingIn does not call.
         Dim serverPort As Integer = UseTcpServer(FreePort())
         OnUi(Sub() M().OnLineButton.PerformClick())
         Assert.True(WaitFor(Function() M().OnLineButton.Text = "Stop Server"))
-        Dim caller As New Net.Sockets.TcpClient("127.0.0.1", serverPort)
+        Dim caller As Net.Sockets.TcpClient = CallIn(serverPort)
         Dim callerPort As Integer = CType(caller.Client.LocalEndPoint, Net.IPEndPoint).Port
         Assert.True(WaitFor(Function() CStr(M().MyCommPipe.MyTelnetServer.RemoteIPport) = CStr(callerPort)))
         caller.Close()
@@ -168,7 +180,7 @@ Public Class LinkTests
             Raise(OnUi(Function() M().TerminalWindow), "OnKeyPress", New KeyPressEventArgs(ch))
             Thread.Sleep(300)
         Next
-        caller = New Net.Sockets.TcpClient("127.0.0.1", serverPort)
+        caller = CallIn(serverPort)
         callerPort = CType(caller.Client.LocalEndPoint, Net.IPEndPoint).Port
         Assert.True(WaitFor(Function() CStr(M().MyCommPipe.MyTelnetServer.RemoteIPport) = CStr(callerPort)))
         caller.Close()
