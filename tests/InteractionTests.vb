@@ -196,6 +196,8 @@ Public Class InteractionTests
         Discover()
         OnUi(Sub() M().BeginInvoke(New Action(Sub() M().BandScopeButton.PerformClick())))
         Harness.Answer("OK")
+        ' The form loads once the message box has closed; a click before that would be undone.
+        Assert.True(WaitFor(Function() Application.OpenForms.OfType(Of Spectrum).Any(Function(f) f.Visible)))
         log = OnUi(Function() LogFilePath & LogFileName).Replace("\", "/")
         If IO.File.Exists(log) Then IO.File.Delete(log)
         Return OnUi(Function() Global.WindowsApplication1.My.MyProject.Forms.Spectrum)
