@@ -11,7 +11,7 @@ Imports System.Net.Sockets
 ''' </summary>
 Module Harness
     Public Radio As RadioStandIn.Radio
-    Public RadioLog As New IO.StringWriter
+    Public RadioLog As New LockedLog
     Public Port As Integer
     Public ConfigFile As String
     Private Marshal As Control
@@ -93,7 +93,7 @@ Module Harness
         Port = CType(l.LocalEndpoint, IPEndPoint).Port
         l.Stop()
         Radio = New RadioStandIn.Radio("RV-M7", "10042", "D45")
-        Radio.Log = IO.TextWriter.Synchronized(RadioLog)
+        Radio.Log = RadioLog
         Radio.Listen(Port)
         Dim home As String = IO.Path.Combine(IO.Path.GetTempPath, "rm-tests-" & Port)
         Environment.SetEnvironmentVariable("USERPROFILE", home)
@@ -152,4 +152,33 @@ Module Harness
         WaitFor(Function() WindowsApplication1.ComState = WindowsApplication1.csSTATE.IDLE And Not M().MyCommPipe.Connected)
         Thread.Sleep(400)
     End Sub
+
+    ' The stand-in writes its log on its own threads while the tests read it, so both take one lock.
+    Public Class LockedLog
+        Inherits IO.StringWriter
+
+        Public Overrides Sub Write(ByVal value As Char)
+            SyncLock Me
+                MyBase.Write(value)
+            End SyncLock
+        End Sub
+
+        Public Overrides Sub Write(ByVal buffer() As Char, ByVal index As Integer, ByVal count As Integer)
+            SyncLock Me
+                MyBase.Write(buffer, index, count)
+            End SyncLock
+        End Sub
+
+        Public Overrides Sub Write(ByVal value As String)
+            SyncLock Me
+                MyBase.Write(value)
+            End SyncLock
+        End Sub
+
+        Public Overrides Function ToString() As String
+            SyncLock Me
+                Return MyBase.ToString
+            End SyncLock
+        End Function
+    End Class
 End Module
