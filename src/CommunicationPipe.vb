@@ -656,7 +656,7 @@ Public Class CommunicationPipe
             ' Each call adds another subscription on top of the Handles clause on RS232Port, and
             ' it is added even when Open later fails. After n calls, one serial error is written n
             ' + 1 times.
-            AddHandler SerPort.ErrorReceived, AddressOf SerialPort1_ErrorReceived
+            AddHandler SerPort.ErrorReceived, AddressOf RS232Port_ErrorReceived
             SerPort.WriteTimeout = 1000
             ' This replaces the encoding set above, so text written to the port is encoded with
             ' Windows code page 1252.
@@ -745,7 +745,7 @@ Public Class CommunicationPipe
     ''' <summary>
     ''' SerialPort raises this event on a secondary thread, not the UI thread.
     ''' </summary>
-    Private Sub SerialPort1_ErrorReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialErrorReceivedEventArgs) Handles RS232Port.ErrorReceived
+    Private Sub RS232Port_ErrorReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialErrorReceivedEventArgs) Handles RS232Port.ErrorReceived
         Try
             Console.WriteLine(e.EventType)
         Catch ex As Exception

@@ -17,8 +17,8 @@ Module Declarations
   Public Const maxSERIALRATES = 20        '1200 bps to 921600
   Public Const maxOTARATES = 20           'OTA data rates
   Public Const maxTRIGBITS = 16
-  Public Const FileExtenstion As String = "rdax"
-  Public Const FileExtenstion_Old As String = "rdat"
+  Public Const FileExtension As String = "rdax"
+  Public Const FileExtension_Old As String = "rdat"
   Public Const MaxComPortTries = 3
   Public Const MAX_TERMINAL_CHARS = 10000
   Public Const maxCOMPORTS = 24
@@ -37,8 +37,8 @@ Module Declarations
   Public Const PASS_WAIT = 0.5 'seconds to wait before firing another "+++"
   Public Const MAX_PASS_WAIT = 30 'seconds to wait for a bad "+++"before giving up
   Public Const ENTERED_PASS_WAIT = 1.5 'seconds to wait before firing another "Pass from user"
-  Public Const COMAND_WAIT = 1.5 'seconds to wait before firing another command
-  Public Const COMAND_WAIT_PING = 5 'seconds to wait before firing another command
+  Public Const COMMAND_WAIT = 1.5 'seconds to wait before firing another command
+  Public Const COMMAND_WAIT_PING = 5 'seconds to wait before firing another command
   ''' <summary>
   ''' CommandQueue is declared with this bound, so it holds entries 0 to 200.
   ''' </summary>

@@ -145,9 +145,9 @@ Public Class FirmwareUpdate
             BlockCountBox.Text = MyXmodem.TotalBlocksSent.ToString
             TransferStatusText.Text = MyXmodem.StatusText
             FileSizeTxt.Text = ByteCount.ToString & "(bytes)"
-            ' If PersentDone is outside the bar's Minimum..Maximum (0..100 by default), this
+            ' If PercentDone is outside the bar's Minimum..Maximum (0..100 by default), this
             ' assignment throws. The catch then skips the visibility and StopThread steps below.
-            ProgressBar1.Value = MyXmodem.PersentDone
+            ProgressBar1.Value = MyXmodem.PercentDone
 
             If MyXmodem.TransferInProgress Then
                 ProgressBar1.Visible = True
@@ -303,7 +303,7 @@ Public Class FirmwareUpdate
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StopButton.Click
+    Private Sub StopButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StopButton.Click
         Try
             ' Sets both cancel flags and stops the transfer timer so no further block is sent on a
             ' tick.

@@ -159,11 +159,11 @@ Partial Public Class Manager
                 ElseIf ComTimer > 5 Then
                     ComState = csSTATE.FAILED_ENTERING
                 End If
-                ' Only an OK moves on. If ProcessRadioReponses throws, the state stays and the
+                ' Only an OK moves on. If ProcessRadioResponses throws, the state stays and the
                 ' timeout still applies.
                 If NewComms.Response = RadioResponses.GotOK Then
                     Try
-                        ProcessRadioReponses()
+                        ProcessRadioResponses()
                         ComState = csSTATE.WAIT4PASSWORDPROMPT
                         ComTimer = 0.0
                     Catch ex As Exception
@@ -225,7 +225,7 @@ Partial Public Class Manager
                 End If
                 If NewComms.Response = RadioResponses.GotOK Then
                     Try
-                        ProcessRadioReponses()
+                        ProcessRadioResponses()
                         ClearMyComData()
                         ' With no ComPorts list, the echo check is skipped.
                         If CurrentRadio.ComPorts Is Nothing = True Then
@@ -259,7 +259,7 @@ Partial Public Class Manager
                 ' At least two reply lines plus an OK are needed. The number read from
                 ' Lines(TotalLines - 1) decides whether echo gets turned off.
                 If NewComms.Response = RadioResponses.GotOK And NewComms.TotalLines > 1 Then
-                    ProcessRadioReponses()
+                    ProcessRadioResponses()
 
                     Dim ParamOut As Integer = 0
                     ' A parsed value other than 3 leaves the state unchanged until the 1.5 timeout
@@ -545,7 +545,7 @@ Partial Public Class Manager
                 End If
 
             Case csSTATE.VALID_RESPONSE
-                ProcessRadioReponses()
+                ProcessRadioResponses()
                 ComState = csSTATE.READY4COMMAND
                 ComTimer = 0
                 If ConnectedInCommandMode = False Or NewComms.CommandSent = "ATSV" Then

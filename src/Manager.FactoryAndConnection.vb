@@ -238,7 +238,7 @@ Partial Public Class Manager
 
     End Function
 
-    Private Sub StopBitsBox_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StopBitsUD.ValueChanged
+    Private Sub StopBitsUD_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StopBitsUD.ValueChanged
         Update3.Checked = True
     End Sub
 
@@ -318,7 +318,7 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub ConfgureTCPIPConnectionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ConfigureTCPIPConnectionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
     End Sub
 
@@ -771,10 +771,10 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CH4button.Click
+    Private Sub CH4button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CH4button.Click
         TestChannel.Value = 4
     End Sub
-    Private Sub Button16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Ch5button.Click
+    Private Sub Ch5button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Ch5button.Click
         TestChannel.Value = 5
     End Sub
 

@@ -115,7 +115,7 @@ Partial Public Class Manager
         InitializeCheckboxFeature(BCLcheck, Rad.GetFeature("ATBC"), False)
         InitializeCheckboxFeature(HW_Flow_Control, Rad.GetFeature("ATCH"), False)
 
-        RemoteAccessLabel.Visible = InitializeCheckboxFeature(RemoteAccessLabel, Rad.GetFeature("ATRV"), True)
+        RemoteAccessCheck.Visible = InitializeCheckboxFeature(RemoteAccessCheck, Rad.GetFeature("ATRV"), True)
         InitializeCheckboxFeature(DataMuteCheck, Rad.GetFeature("DATAMUTE"), False)
 
 
@@ -128,7 +128,7 @@ Partial Public Class Manager
         'Channel and Freq group
         '*********************************************************************************
         InitializeCheckboxFeature(BCLcheck, Rad.BusyChanLock, False)
-        InitializeCheckboxFeature(RemoteAccessLabel, Rad.RemoteAccess, True)
+        InitializeCheckboxFeature(RemoteAccessCheck, Rad.RemoteAccess, True)
 
 
         ' Only the first COM port is shown. An empty list disables the group, while a missing list

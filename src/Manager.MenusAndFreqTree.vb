@@ -263,7 +263,7 @@ Partial Public Class Manager
         Next
     End Sub
 
-    Private Sub ToolStripMenuItem4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles WMXMenuItem.Click
+    Private Sub WMXMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles WMXMenuItem.Click
         WMX.Show()
 
 
@@ -388,7 +388,7 @@ Partial Public Class Manager
     Private Sub In0List_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles In0List.Validating
 
     End Sub
-    Private Sub CheckedListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Trig1CLB.SelectedIndexChanged
+    Private Sub Trig1CLB_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Trig1CLB.SelectedIndexChanged
     End Sub
     Private Sub EncryptionDD_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles EncryptionDD.SelectedIndexChanged
         Try

@@ -201,7 +201,7 @@ Partial Public Class Manager
         Update4.Checked = True
     End Sub
 
-    Private Sub RemoteAccessCheck_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoteAccessLabel.CheckedChanged
+    Private Sub RemoteAccessCheck_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoteAccessCheck.CheckedChanged
         Update4.Checked = True
     End Sub
 
@@ -213,10 +213,10 @@ Partial Public Class Manager
         Update4.Checked = True
     End Sub
 
-    Private Sub SatusTextTop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusTextTop.Click
+    Private Sub StatusTextTop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusTextTop.Click
     End Sub
 
-    Private Sub SatusTextTop_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusTextTop.MouseHover
+    Private Sub StatusTextTop_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusTextTop.MouseHover
         ' The tooltip shows the whole error log, or "No Errors" when it is empty.
         If Len(ErrorLog) > 0 Then
             mytip.Active = True
@@ -317,7 +317,7 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub LoadSetingsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LoadSettingsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
     End Sub
 

@@ -244,7 +244,7 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub Label8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SerialBaudLabel.Click
+    Private Sub SerialBaudLabel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SerialBaudLabel.Click
 
     End Sub
 
@@ -283,7 +283,7 @@ Partial Public Class Manager
     End Sub
 
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles DiscoverButton.Click
+    Private Sub DiscoverButton_Click(sender As Object, e As EventArgs) Handles DiscoverButton.Click
 
         Try
             If MyFirmwareUpdate.Visible = True Then
@@ -446,7 +446,7 @@ Partial Public Class Manager
     End Function
 
 
-    Public Sub ProcessRadioReponses()
+    Public Sub ProcessRadioResponses()
 
         'In this function, process the contents of the CommandSent variable to see if the radio actually responded.
         '  Note:  Some answer lines may be continuation lines from the previous command.

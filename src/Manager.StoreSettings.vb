@@ -26,7 +26,7 @@ Partial Public Class Manager
         End Try
     End Sub
 
-    Private Sub ConnectionButton(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OnLineButton.Click
+    Private Sub OnLineButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OnLineButton.Click
         TerminalWindow.Clear()
         ' Pending commands are dropped first so EXIT is the next command sent.
         FlushQueue()

@@ -483,7 +483,7 @@ Public Class WMX
         Dim SourceIndex As Integer = InStr(WMX, Chr(WMX_S1))
         Dim DestEndPos As Integer = InStr(WMX, Chr(WMX_S2))
         Dim SepPos As Integer = InStr(WMX, Chr(WMX_S4))
-        Dim SeperatorPos As Integer
+        Dim SeparatorPos As Integer
         Dim EndOfDataPos As Integer
         Dim EndOfMssgPos As Integer
         Dim IndexPtr As Integer
@@ -491,14 +491,14 @@ Public Class WMX
         Dim TestChar As Byte
 
         ' get message destination
-        SeperatorPos = InStr(WMX, Chr(WMX_SOT))
+        SeparatorPos = InStr(WMX, Chr(WMX_SOT))
         EndOfDataPos = InStr(WMX, Chr(WMX_ETX))
         EndOfMssgPos = InStr(WMX, Chr(WMX_EOT))
-        If SeperatorPos > 0 And EndOfDataPos > SeperatorPos And EndOfMssgPos < MAX_WMX_LEN And EndOfDataPos < EndOfMssgPos And SeperatorPos < EndOfDataPos Then
+        If SeparatorPos > 0 And EndOfDataPos > SeparatorPos And EndOfMssgPos < MAX_WMX_LEN And EndOfDataPos < EndOfMssgPos And SeparatorPos < EndOfDataPos Then
             IndexPtr = 2
             Dim TestChar2 As String = Mid(WMX, IndexPtr, 2)
             WMXstruc.Destination = ""
-            Do While Asc(TestChar2) >= &H30 And Cntr < 5 And IndexPtr < SeperatorPos
+            Do While Asc(TestChar2) >= &H30 And Cntr < 5 And IndexPtr < SeparatorPos
                 WMXstruc.Destination = WMXstruc.Destination & TestChar2
                 IndexPtr += 1
                 TestChar2 = Mid(WMX, IndexPtr, 1)
@@ -509,7 +509,7 @@ Public Class WMX
             If SourceIndex > 0 Then
                 IndexPtr = SourceIndex + 1
                 TestChar2 = Mid(WMX, IndexPtr, 1)
-                Do While Asc(TestChar2) >= &H30 And Cntr < 5 And IndexPtr < SeperatorPos
+                Do While Asc(TestChar2) >= &H30 And Cntr < 5 And IndexPtr < SeparatorPos
                     WMXstruc.Source = WMXstruc.Source & TestChar2
                     IndexPtr += 1
                     TestChar2 = Mid(WMX, IndexPtr, 1)
@@ -545,10 +545,10 @@ Public Class WMX
             End If
             '=========================================================================================
             ' Get the message to the WMX structure
-            IndexPtr = SeperatorPos + 1
+            IndexPtr = SeparatorPos + 1
             TestVal = 0
             WMXstruc.DataBytes = New Byte(EndOfDataPos) {}
-            Do While IndexPtr < EndOfDataPos - SeperatorPos
+            Do While IndexPtr < EndOfDataPos - SeparatorPos
                 TestChar = CByte(Asc(Mid(WMX, IndexPtr, 1)))
                 If TestChar = &HFF Then
                     IndexPtr += 1

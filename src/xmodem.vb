@@ -16,7 +16,7 @@ Public Class Xmodem
     Friend TotalNAKcount As Integer = 0
     Friend StatusText As String = "Initializing"
     Friend ProtocolText As String = "XModem"
-    Friend PersentDone As Integer = 0
+    Friend PercentDone As Integer = 0
     Friend OneK As Boolean = False
     Friend TotalResponsesIn As Integer = 0
     Friend StateCounter As Integer = 0
@@ -75,7 +75,7 @@ Public Class Xmodem
             ' the transfer ends.
             BytestoSend = BytesSend
             ByteCountToSend = Len
-            PersentDone = 0
+            PercentDone = 0
             TransferInProgress = True
             If (OneK) Then
                 ProtocolText = "XModem 1K"
@@ -211,12 +211,12 @@ Public Class Xmodem
         If (ByteCountToSend > 0) Then
             ' BytesTransferred can pass ByteCountToSend because it counts whole blocks, hence the
             ' clamp below. For example, 256 of 1000 bytes gives 25.6, stored as 26.
-            PersentDone = (BytesTransferred / ByteCountToSend) * 100
+            PercentDone = (BytesTransferred / ByteCountToSend) * 100
         Else
-            PersentDone = 100
+            PercentDone = 100
         End If
-        If (PersentDone > 100) Then
-            PersentDone = 100
+        If (PercentDone > 100) Then
+            PercentDone = 100
         End If
     End Sub
 
