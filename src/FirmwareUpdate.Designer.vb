@@ -30,7 +30,7 @@ Partial Class FirmwareUpdate
         Me.TransferStatusText = New System.Windows.Forms.TextBox
         Me.Label6 = New System.Windows.Forms.Label
         Me.BlockErrBox = New System.Windows.Forms.TextBox
-        Me.Label5 = New System.Windows.Forms.Label
+        Me.BlockCountLabel = New System.Windows.Forms.Label
         Me.BlockCountBox = New System.Windows.Forms.TextBox
         Me.ProtocolBox = New System.Windows.Forms.Label
         Me.StateBox = New System.Windows.Forms.TextBox
@@ -44,8 +44,8 @@ Partial Class FirmwareUpdate
         Me.FileNameBox = New System.Windows.Forms.TextBox
         Me.GroupBox2 = New System.Windows.Forms.GroupBox
         Me.FileSizeTxt = New System.Windows.Forms.Label
-        Me.Button2 = New System.Windows.Forms.Button
-        Me.Button3 = New System.Windows.Forms.Button
+        Me.ChangeFileButton = New System.Windows.Forms.Button
+        Me.SendFirmwareButton = New System.Windows.Forms.Button
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.BootStateText = New System.Windows.Forms.Label
         Me.GroupBox1.SuspendLayout()
@@ -69,7 +69,7 @@ Partial Class FirmwareUpdate
         Me.GroupBox1.Controls.Add(Me.TransferStatusText)
         Me.GroupBox1.Controls.Add(Me.Label6)
         Me.GroupBox1.Controls.Add(Me.BlockErrBox)
-        Me.GroupBox1.Controls.Add(Me.Label5)
+        Me.GroupBox1.Controls.Add(Me.BlockCountLabel)
         Me.GroupBox1.Controls.Add(Me.BlockCountBox)
         Me.GroupBox1.Controls.Add(Me.ProtocolBox)
         Me.GroupBox1.Controls.Add(Me.StateBox)
@@ -125,14 +125,14 @@ Partial Class FirmwareUpdate
         Me.BlockErrBox.Size = New System.Drawing.Size(59, 20)
         Me.BlockErrBox.TabIndex = 13
         '
-        'Label5
+        'BlockCountLabel
         '
-        Me.Label5.AutoSize = True
-        Me.Label5.Location = New System.Drawing.Point(107, 61)
-        Me.Label5.Name = "Label5"
-        Me.Label5.Size = New System.Drawing.Size(65, 13)
-        Me.Label5.TabIndex = 12
-        Me.Label5.Text = "Block Count"
+        Me.BlockCountLabel.AutoSize = True
+        Me.BlockCountLabel.Location = New System.Drawing.Point(107, 61)
+        Me.BlockCountLabel.Name = "BlockCountLabel"
+        Me.BlockCountLabel.Size = New System.Drawing.Size(65, 13)
+        Me.BlockCountLabel.TabIndex = 12
+        Me.BlockCountLabel.Text = "Block Count"
         '
         'BlockCountBox
         '
@@ -228,7 +228,7 @@ Partial Class FirmwareUpdate
         'GroupBox2
         '
         Me.GroupBox2.Controls.Add(Me.FileSizeTxt)
-        Me.GroupBox2.Controls.Add(Me.Button2)
+        Me.GroupBox2.Controls.Add(Me.ChangeFileButton)
         Me.GroupBox2.Controls.Add(Me.FileNameBox)
         Me.GroupBox2.Location = New System.Drawing.Point(12, 76)
         Me.GroupBox2.Name = "GroupBox2"
@@ -246,24 +246,24 @@ Partial Class FirmwareUpdate
         Me.FileSizeTxt.TabIndex = 11
         Me.FileSizeTxt.Text = "Size"
         '
-        'Button2
+        'ChangeFileButton
         '
-        Me.Button2.Location = New System.Drawing.Point(143, 16)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(96, 21)
-        Me.Button2.TabIndex = 10
-        Me.Button2.Text = "Change File"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.ChangeFileButton.Location = New System.Drawing.Point(143, 16)
+        Me.ChangeFileButton.Name = "ChangeFileButton"
+        Me.ChangeFileButton.Size = New System.Drawing.Size(96, 21)
+        Me.ChangeFileButton.TabIndex = 10
+        Me.ChangeFileButton.Text = "Change File"
+        Me.ChangeFileButton.UseVisualStyleBackColor = True
         '
-        'Button3
+        'SendFirmwareButton
         '
-        Me.Button3.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.Button3.Location = New System.Drawing.Point(12, 350)
-        Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(193, 24)
-        Me.Button3.TabIndex = 12
-        Me.Button3.Text = "Send New Firmware to Radio"
-        Me.Button3.UseVisualStyleBackColor = True
+        Me.SendFirmwareButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.SendFirmwareButton.Location = New System.Drawing.Point(12, 350)
+        Me.SendFirmwareButton.Name = "SendFirmwareButton"
+        Me.SendFirmwareButton.Size = New System.Drawing.Size(193, 24)
+        Me.SendFirmwareButton.TabIndex = 12
+        Me.SendFirmwareButton.Text = "Send New Firmware to Radio"
+        Me.SendFirmwareButton.UseVisualStyleBackColor = True
         '
         'Timer1
         '
@@ -284,7 +284,7 @@ Partial Class FirmwareUpdate
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(293, 386)
         Me.Controls.Add(Me.BootStateText)
-        Me.Controls.Add(Me.Button3)
+        Me.Controls.Add(Me.SendFirmwareButton)
         Me.Controls.Add(Me.GroupBox2)
         Me.Controls.Add(Me.BootloadTypeBox)
         Me.Controls.Add(Me.Label3)
@@ -313,11 +313,11 @@ Partial Class FirmwareUpdate
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents FileNameBox As System.Windows.Forms.TextBox
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
-    Friend WithEvents Button2 As System.Windows.Forms.Button
-    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents ChangeFileButton As System.Windows.Forms.Button
+    Friend WithEvents SendFirmwareButton As System.Windows.Forms.Button
     Friend WithEvents ProtocolBox As System.Windows.Forms.Label
     Friend WithEvents StateBox As System.Windows.Forms.TextBox
-    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents BlockCountLabel As System.Windows.Forms.Label
     Friend WithEvents BlockCountBox As System.Windows.Forms.TextBox
     Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents BlockErrBox As System.Windows.Forms.TextBox

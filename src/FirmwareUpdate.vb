@@ -316,7 +316,7 @@ Public Class FirmwareUpdate
 
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+    Private Sub SendFirmwareButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SendFirmwareButton.Click
         Try
             If MyXmodem.TransferInProgress Then
                 MsgBox("Wait.  Transfer is already in progress.")
@@ -334,7 +334,7 @@ Public Class FirmwareUpdate
         End Try
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub ChangeFileButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChangeFileButton.Click
         Try
             GetFileName()
             UpdateFormInformation()
@@ -344,7 +344,7 @@ Public Class FirmwareUpdate
         End Try
     End Sub
 
-    Private Sub Label5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label5.Click
+    Private Sub BlockCountLabel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BlockCountLabel.Click
 
     End Sub
 

@@ -2,7 +2,7 @@ Partial Class Manager
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents AdvancedGroup1 As System.Windows.Forms.GroupBox
-    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents StatusGroupBox As System.Windows.Forms.GroupBox
     Friend WithEvents StatusTextTop As System.Windows.Forms.Label
     Friend WithEvents POlabel As System.Windows.Forms.Label
     Friend WithEvents PowerOutputSetting As System.Windows.Forms.NumericUpDown

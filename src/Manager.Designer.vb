@@ -32,7 +32,7 @@ Partial Class Manager
         Me.ButtonBox = New System.Windows.Forms.GroupBox
         Me.ClearUpdates = New System.Windows.Forms.Button
         Me.RadioStatus = New System.Windows.Forms.Label
-        Me.Button5 = New System.Windows.Forms.Button
+        Me.DefaultsButton = New System.Windows.Forms.Button
         Me.StoreAllBut = New System.Windows.Forms.Button
         Me.OnLineButton = New System.Windows.Forms.Button
         Me.DiscoverButton = New System.Windows.Forms.Button
@@ -203,29 +203,29 @@ Partial Class Manager
         Me.PingButton = New System.Windows.Forms.Button
         Me.BandScopeButton = New System.Windows.Forms.Button
         Me.FactoryBox = New System.Windows.Forms.GroupBox
-        Me.Button13 = New System.Windows.Forms.Button
+        Me.TXPreambleButton = New System.Windows.Forms.Button
         Me.ConfigFileText = New System.Windows.Forms.Label
-        Me.Button12 = New System.Windows.Forms.Button
+        Me.TechTableButton = New System.Windows.Forms.Button
         Me.FreqRangeText = New System.Windows.Forms.Label
         Me.Label7 = New System.Windows.Forms.Label
         Me.RadioTypeBox = New System.Windows.Forms.TextBox
-        Me.Button11 = New System.Windows.Forms.Button
-        Me.Button10 = New System.Windows.Forms.Button
+        Me.Minus100dBmButton = New System.Windows.Forms.Button
+        Me.Minus70dBmButton = New System.Windows.Forms.Button
         Me.Label40 = New System.Windows.Forms.Label
         Me.RSSIval = New System.Windows.Forms.TextBox
-        Me.Button9 = New System.Windows.Forms.Button
-        Me.Button8 = New System.Windows.Forms.Button
+        Me.PO100Button = New System.Windows.Forms.Button
+        Me.PO10Button = New System.Windows.Forms.Button
         Me.GroupBox2 = New System.Windows.Forms.GroupBox
         Me.Label41 = New System.Windows.Forms.Label
         Me.PowerCalibration = New System.Windows.Forms.NumericUpDown
         Me.Label39 = New System.Windows.Forms.Label
         Me.CarrierDetectThreshold = New System.Windows.Forms.NumericUpDown
-        Me.Button7 = New System.Windows.Forms.Button
+        Me.ATSVbutton = New System.Windows.Forms.Button
         Me.Label38 = New System.Windows.Forms.Label
         Me.modulation = New System.Windows.Forms.NumericUpDown
         Me.Label37 = New System.Windows.Forms.Label
         Me.FreqOffset = New System.Windows.Forms.NumericUpDown
-        Me.Button6 = New System.Windows.Forms.Button
+        Me.FactoryReadButton = New System.Windows.Forms.Button
         Me.LowBalance = New System.Windows.Forms.NumericUpDown
         Me.Label36 = New System.Windows.Forms.Label
         Me.Label35 = New System.Windows.Forms.Label
@@ -240,7 +240,7 @@ Partial Class Manager
         Me.Label12 = New System.Windows.Forms.Label
         Me.Label11 = New System.Windows.Forms.Label
         Me.Label10 = New System.Windows.Forms.Label
-        Me.Button14 = New System.Windows.Forms.Button
+        Me.SendAllButton = New System.Windows.Forms.Button
         Me.UpperButton = New System.Windows.Forms.Button
         Me.RXfreq = New System.Windows.Forms.Label
         Me.MidButton = New System.Windows.Forms.Button
@@ -250,13 +250,13 @@ Partial Class Manager
         Me.UnkeyButton = New System.Windows.Forms.Button
         Me.TXsquarebutton = New System.Windows.Forms.Button
         Me.CWbutton = New System.Windows.Forms.Button
-        Me.Button3 = New System.Windows.Forms.Button
+        Me.TXRandomButton = New System.Windows.Forms.Button
         Me.AdvancedLabel = New System.Windows.Forms.Label
         Me.RetrieveGroup = New System.Windows.Forms.GroupBox
-        Me.Button4 = New System.Windows.Forms.Button
-        Me.Button2 = New System.Windows.Forms.Button
-        Me.Button1 = New System.Windows.Forms.Button
-        Me.GroupBox4 = New System.Windows.Forms.GroupBox
+        Me.GPSStatisticsButton = New System.Windows.Forms.Button
+        Me.EventCountersButton = New System.Windows.Forms.Button
+        Me.BasicStatisticsButton = New System.Windows.Forms.Button
+        Me.StatusGroupBox = New System.Windows.Forms.GroupBox
         Me.ProgressBar2 = New System.Windows.Forms.ProgressBar
         Me.StatusTextTop = New System.Windows.Forms.Label
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog
@@ -265,21 +265,21 @@ Partial Class Manager
         Me.BERTtimer = New System.Windows.Forms.Timer(Me.components)
         Me.QueueSize = New System.Windows.Forms.Label
         Me.MenuStrip2 = New System.Windows.Forms.MenuStrip
-        Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem
+        Me.FileMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.LoadSetupMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.SaveSetupMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.WMXMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem5 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem6 = New System.Windows.Forms.ToolStripMenuItem
+        Me.UpdateFirmwareMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ExitMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ViewMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem8 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem9 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem10 = New System.Windows.Forms.ToolStripMenuItem
+        Me.BasicMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ExpertMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.MyIPAddressMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.DisplayParserTSMI = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem11 = New System.Windows.Forms.ToolStripMenuItem
+        Me.HelpMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.HelpContentsMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator
-        Me.ToolStripMenuItem14 = New System.Windows.Forms.ToolStripMenuItem
+        Me.AboutMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog
         Me.TimeLabel = New System.Windows.Forms.Label
         Me.TerminalWindow = New UILibrary.ShellControl
@@ -343,7 +343,7 @@ Partial Class Manager
         Me.GroupBox1.SuspendLayout()
         CType(Me.TestChannel, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.RetrieveGroup.SuspendLayout()
-        Me.GroupBox4.SuspendLayout()
+        Me.StatusGroupBox.SuspendLayout()
         Me.MenuStrip2.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -525,7 +525,7 @@ Partial Class Manager
         '
         Me.ButtonBox.Controls.Add(Me.ClearUpdates)
         Me.ButtonBox.Controls.Add(Me.RadioStatus)
-        Me.ButtonBox.Controls.Add(Me.Button5)
+        Me.ButtonBox.Controls.Add(Me.DefaultsButton)
         Me.ButtonBox.Controls.Add(Me.StoreAllBut)
         Me.ButtonBox.Controls.Add(Me.OnLineButton)
         Me.ButtonBox.Controls.Add(Me.DiscoverButton)
@@ -562,17 +562,17 @@ Partial Class Manager
         Me.RadioStatus.TabIndex = 9
         Me.RadioStatus.Text = "Label34"
         '
-        'Button5
+        'DefaultsButton
         '
-        Me.HelpProvider1.SetHelpKeyword(Me.Button5, "Defaults")
-        Me.HelpProvider1.SetHelpNavigator(Me.Button5, System.Windows.Forms.HelpNavigator.Index)
-        Me.Button5.Location = New System.Drawing.Point(325, 62)
-        Me.Button5.Name = "Button5"
-        Me.HelpProvider1.SetShowHelp(Me.Button5, True)
-        Me.Button5.Size = New System.Drawing.Size(83, 26)
-        Me.Button5.TabIndex = 8
-        Me.Button5.Text = "Defaults"
-        Me.Button5.UseVisualStyleBackColor = True
+        Me.HelpProvider1.SetHelpKeyword(Me.DefaultsButton, "Defaults")
+        Me.HelpProvider1.SetHelpNavigator(Me.DefaultsButton, System.Windows.Forms.HelpNavigator.Index)
+        Me.DefaultsButton.Location = New System.Drawing.Point(325, 62)
+        Me.DefaultsButton.Name = "DefaultsButton"
+        Me.HelpProvider1.SetShowHelp(Me.DefaultsButton, True)
+        Me.DefaultsButton.Size = New System.Drawing.Size(83, 26)
+        Me.DefaultsButton.TabIndex = 8
+        Me.DefaultsButton.Text = "Defaults"
+        Me.DefaultsButton.UseVisualStyleBackColor = True
         '
         'StoreAllBut
         '
@@ -2331,24 +2331,24 @@ Partial Class Manager
         '
         'FactoryBox
         '
-        Me.FactoryBox.Controls.Add(Me.Button13)
+        Me.FactoryBox.Controls.Add(Me.TXPreambleButton)
         Me.FactoryBox.Controls.Add(Me.ConfigFileText)
-        Me.FactoryBox.Controls.Add(Me.Button12)
+        Me.FactoryBox.Controls.Add(Me.TechTableButton)
         Me.FactoryBox.Controls.Add(Me.FreqRangeText)
         Me.FactoryBox.Controls.Add(Me.Label7)
         Me.FactoryBox.Controls.Add(Me.RadioTypeBox)
-        Me.FactoryBox.Controls.Add(Me.Button11)
-        Me.FactoryBox.Controls.Add(Me.Button10)
+        Me.FactoryBox.Controls.Add(Me.Minus100dBmButton)
+        Me.FactoryBox.Controls.Add(Me.Minus70dBmButton)
         Me.FactoryBox.Controls.Add(Me.Label40)
         Me.FactoryBox.Controls.Add(Me.RSSIval)
-        Me.FactoryBox.Controls.Add(Me.Button9)
-        Me.FactoryBox.Controls.Add(Me.Button8)
+        Me.FactoryBox.Controls.Add(Me.PO100Button)
+        Me.FactoryBox.Controls.Add(Me.PO10Button)
         Me.FactoryBox.Controls.Add(Me.GroupBox2)
         Me.FactoryBox.Controls.Add(Me.GroupBox1)
         Me.FactoryBox.Controls.Add(Me.UnkeyButton)
         Me.FactoryBox.Controls.Add(Me.TXsquarebutton)
         Me.FactoryBox.Controls.Add(Me.CWbutton)
-        Me.FactoryBox.Controls.Add(Me.Button3)
+        Me.FactoryBox.Controls.Add(Me.TXRandomButton)
         Me.FactoryBox.Location = New System.Drawing.Point(219, 7)
         Me.FactoryBox.Name = "FactoryBox"
         Me.FactoryBox.Size = New System.Drawing.Size(557, 265)
@@ -2356,14 +2356,14 @@ Partial Class Manager
         Me.FactoryBox.TabStop = False
         Me.FactoryBox.Text = "Test Functions"
         '
-        'Button13
+        'TXPreambleButton
         '
-        Me.Button13.Location = New System.Drawing.Point(273, 91)
-        Me.Button13.Name = "Button13"
-        Me.Button13.Size = New System.Drawing.Size(92, 23)
-        Me.Button13.TabIndex = 21
-        Me.Button13.Text = "TX Preamble"
-        Me.Button13.UseVisualStyleBackColor = True
+        Me.TXPreambleButton.Location = New System.Drawing.Point(273, 91)
+        Me.TXPreambleButton.Name = "TXPreambleButton"
+        Me.TXPreambleButton.Size = New System.Drawing.Size(92, 23)
+        Me.TXPreambleButton.TabIndex = 21
+        Me.TXPreambleButton.Text = "TX Preamble"
+        Me.TXPreambleButton.UseVisualStyleBackColor = True
         '
         'ConfigFileText
         '
@@ -2374,14 +2374,14 @@ Partial Class Manager
         Me.ConfigFileText.TabIndex = 20
         Me.ConfigFileText.Text = "Label9"
         '
-        'Button12
+        'TechTableButton
         '
-        Me.Button12.Location = New System.Drawing.Point(243, 231)
-        Me.Button12.Name = "Button12"
-        Me.Button12.Size = New System.Drawing.Size(115, 22)
-        Me.Button12.TabIndex = 19
-        Me.Button12.Text = "Tech Table"
-        Me.Button12.UseVisualStyleBackColor = True
+        Me.TechTableButton.Location = New System.Drawing.Point(243, 231)
+        Me.TechTableButton.Name = "TechTableButton"
+        Me.TechTableButton.Size = New System.Drawing.Size(115, 22)
+        Me.TechTableButton.TabIndex = 19
+        Me.TechTableButton.Text = "Tech Table"
+        Me.TechTableButton.UseVisualStyleBackColor = True
         '
         'FreqRangeText
         '
@@ -2410,23 +2410,23 @@ Partial Class Manager
         Me.RadioTypeBox.Size = New System.Drawing.Size(52, 21)
         Me.RadioTypeBox.TabIndex = 16
         '
-        'Button11
+        'Minus100dBmButton
         '
-        Me.Button11.Location = New System.Drawing.Point(104, 196)
-        Me.Button11.Name = "Button11"
-        Me.Button11.Size = New System.Drawing.Size(72, 21)
-        Me.Button11.TabIndex = 15
-        Me.Button11.Text = "-100dBm"
-        Me.Button11.UseVisualStyleBackColor = True
+        Me.Minus100dBmButton.Location = New System.Drawing.Point(104, 196)
+        Me.Minus100dBmButton.Name = "Minus100dBmButton"
+        Me.Minus100dBmButton.Size = New System.Drawing.Size(72, 21)
+        Me.Minus100dBmButton.TabIndex = 15
+        Me.Minus100dBmButton.Text = "-100dBm"
+        Me.Minus100dBmButton.UseVisualStyleBackColor = True
         '
-        'Button10
+        'Minus70dBmButton
         '
-        Me.Button10.Location = New System.Drawing.Point(104, 168)
-        Me.Button10.Name = "Button10"
-        Me.Button10.Size = New System.Drawing.Size(72, 24)
-        Me.Button10.TabIndex = 14
-        Me.Button10.Text = "-70dBm"
-        Me.Button10.UseVisualStyleBackColor = True
+        Me.Minus70dBmButton.Location = New System.Drawing.Point(104, 168)
+        Me.Minus70dBmButton.Name = "Minus70dBmButton"
+        Me.Minus70dBmButton.Size = New System.Drawing.Size(72, 24)
+        Me.Minus70dBmButton.TabIndex = 14
+        Me.Minus70dBmButton.Text = "-70dBm"
+        Me.Minus70dBmButton.UseVisualStyleBackColor = True
         '
         'Label40
         '
@@ -2445,23 +2445,23 @@ Partial Class Manager
         Me.RSSIval.Size = New System.Drawing.Size(52, 21)
         Me.RSSIval.TabIndex = 12
         '
-        'Button9
+        'PO100Button
         '
-        Me.Button9.Location = New System.Drawing.Point(17, 196)
-        Me.Button9.Name = "Button9"
-        Me.Button9.Size = New System.Drawing.Size(72, 21)
-        Me.Button9.TabIndex = 11
-        Me.Button9.Text = "PO 100%"
-        Me.Button9.UseVisualStyleBackColor = True
+        Me.PO100Button.Location = New System.Drawing.Point(17, 196)
+        Me.PO100Button.Name = "PO100Button"
+        Me.PO100Button.Size = New System.Drawing.Size(72, 21)
+        Me.PO100Button.TabIndex = 11
+        Me.PO100Button.Text = "PO 100%"
+        Me.PO100Button.UseVisualStyleBackColor = True
         '
-        'Button8
+        'PO10Button
         '
-        Me.Button8.Location = New System.Drawing.Point(17, 168)
-        Me.Button8.Name = "Button8"
-        Me.Button8.Size = New System.Drawing.Size(72, 24)
-        Me.Button8.TabIndex = 10
-        Me.Button8.Text = "PO 10%"
-        Me.Button8.UseVisualStyleBackColor = True
+        Me.PO10Button.Location = New System.Drawing.Point(17, 168)
+        Me.PO10Button.Name = "PO10Button"
+        Me.PO10Button.Size = New System.Drawing.Size(72, 24)
+        Me.PO10Button.TabIndex = 10
+        Me.PO10Button.Text = "PO 10%"
+        Me.PO10Button.UseVisualStyleBackColor = True
         '
         'GroupBox2
         '
@@ -2469,12 +2469,12 @@ Partial Class Manager
         Me.GroupBox2.Controls.Add(Me.PowerCalibration)
         Me.GroupBox2.Controls.Add(Me.Label39)
         Me.GroupBox2.Controls.Add(Me.CarrierDetectThreshold)
-        Me.GroupBox2.Controls.Add(Me.Button7)
+        Me.GroupBox2.Controls.Add(Me.ATSVbutton)
         Me.GroupBox2.Controls.Add(Me.Label38)
         Me.GroupBox2.Controls.Add(Me.modulation)
         Me.GroupBox2.Controls.Add(Me.Label37)
         Me.GroupBox2.Controls.Add(Me.FreqOffset)
-        Me.GroupBox2.Controls.Add(Me.Button6)
+        Me.GroupBox2.Controls.Add(Me.FactoryReadButton)
         Me.GroupBox2.Controls.Add(Me.LowBalance)
         Me.GroupBox2.Controls.Add(Me.Label36)
         Me.GroupBox2.Controls.Add(Me.Label35)
@@ -2521,14 +2521,14 @@ Partial Class Manager
         Me.CarrierDetectThreshold.Size = New System.Drawing.Size(58, 21)
         Me.CarrierDetectThreshold.TabIndex = 21
         '
-        'Button7
+        'ATSVbutton
         '
-        Me.Button7.Location = New System.Drawing.Point(95, 187)
-        Me.Button7.Name = "Button7"
-        Me.Button7.Size = New System.Drawing.Size(65, 27)
-        Me.Button7.TabIndex = 20
-        Me.Button7.Text = "ATSV"
-        Me.Button7.UseVisualStyleBackColor = True
+        Me.ATSVbutton.Location = New System.Drawing.Point(95, 187)
+        Me.ATSVbutton.Name = "ATSVbutton"
+        Me.ATSVbutton.Size = New System.Drawing.Size(65, 27)
+        Me.ATSVbutton.TabIndex = 20
+        Me.ATSVbutton.Text = "ATSV"
+        Me.ATSVbutton.UseVisualStyleBackColor = True
         '
         'Label38
         '
@@ -2562,14 +2562,14 @@ Partial Class Manager
         Me.FreqOffset.Size = New System.Drawing.Size(58, 21)
         Me.FreqOffset.TabIndex = 16
         '
-        'Button6
+        'FactoryReadButton
         '
-        Me.Button6.Location = New System.Drawing.Point(9, 188)
-        Me.Button6.Name = "Button6"
-        Me.Button6.Size = New System.Drawing.Size(74, 27)
-        Me.Button6.TabIndex = 15
-        Me.Button6.Text = "Read Settings"
-        Me.Button6.UseVisualStyleBackColor = True
+        Me.FactoryReadButton.Location = New System.Drawing.Point(9, 188)
+        Me.FactoryReadButton.Name = "FactoryReadButton"
+        Me.FactoryReadButton.Size = New System.Drawing.Size(74, 27)
+        Me.FactoryReadButton.TabIndex = 15
+        Me.FactoryReadButton.Text = "Read Settings"
+        Me.FactoryReadButton.UseVisualStyleBackColor = True
         '
         'LowBalance
         '
@@ -2628,7 +2628,7 @@ Partial Class Manager
         Me.GroupBox1.Controls.Add(Me.Label12)
         Me.GroupBox1.Controls.Add(Me.Label11)
         Me.GroupBox1.Controls.Add(Me.Label10)
-        Me.GroupBox1.Controls.Add(Me.Button14)
+        Me.GroupBox1.Controls.Add(Me.SendAllButton)
         Me.GroupBox1.Controls.Add(Me.UpperButton)
         Me.GroupBox1.Controls.Add(Me.RXfreq)
         Me.GroupBox1.Controls.Add(Me.MidButton)
@@ -2711,14 +2711,14 @@ Partial Class Manager
         Me.Label10.TabIndex = 22
         Me.Label10.Text = "3"
         '
-        'Button14
+        'SendAllButton
         '
-        Me.Button14.Location = New System.Drawing.Point(12, 100)
-        Me.Button14.Name = "Button14"
-        Me.Button14.Size = New System.Drawing.Size(72, 26)
-        Me.Button14.TabIndex = 21
-        Me.Button14.Text = "Send All"
-        Me.Button14.UseVisualStyleBackColor = True
+        Me.SendAllButton.Location = New System.Drawing.Point(12, 100)
+        Me.SendAllButton.Name = "SendAllButton"
+        Me.SendAllButton.Size = New System.Drawing.Size(72, 26)
+        Me.SendAllButton.TabIndex = 21
+        Me.SendAllButton.Text = "Send All"
+        Me.SendAllButton.UseVisualStyleBackColor = True
         '
         'UpperButton
         '
@@ -2808,14 +2808,14 @@ Partial Class Manager
         Me.CWbutton.Text = "TX CW"
         Me.CWbutton.UseVisualStyleBackColor = True
         '
-        'Button3
+        'TXRandomButton
         '
-        Me.Button3.Location = New System.Drawing.Point(272, 15)
-        Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(92, 23)
-        Me.Button3.TabIndex = 0
-        Me.Button3.Text = "TX Random"
-        Me.Button3.UseVisualStyleBackColor = True
+        Me.TXRandomButton.Location = New System.Drawing.Point(272, 15)
+        Me.TXRandomButton.Name = "TXRandomButton"
+        Me.TXRandomButton.Size = New System.Drawing.Size(92, 23)
+        Me.TXRandomButton.TabIndex = 0
+        Me.TXRandomButton.Text = "TX Random"
+        Me.TXRandomButton.UseVisualStyleBackColor = True
         '
         'AdvancedLabel
         '
@@ -2829,9 +2829,9 @@ Partial Class Manager
         '
         'RetrieveGroup
         '
-        Me.RetrieveGroup.Controls.Add(Me.Button4)
-        Me.RetrieveGroup.Controls.Add(Me.Button2)
-        Me.RetrieveGroup.Controls.Add(Me.Button1)
+        Me.RetrieveGroup.Controls.Add(Me.GPSStatisticsButton)
+        Me.RetrieveGroup.Controls.Add(Me.EventCountersButton)
+        Me.RetrieveGroup.Controls.Add(Me.BasicStatisticsButton)
         Me.RetrieveGroup.Location = New System.Drawing.Point(13, 23)
         Me.RetrieveGroup.Name = "RetrieveGroup"
         Me.RetrieveGroup.Size = New System.Drawing.Size(199, 109)
@@ -2839,48 +2839,48 @@ Partial Class Manager
         Me.RetrieveGroup.TabStop = False
         Me.RetrieveGroup.Text = "Retrieve Information"
         '
-        'Button4
+        'GPSStatisticsButton
         '
-        Me.Button4.Location = New System.Drawing.Point(16, 78)
-        Me.Button4.Name = "Button4"
-        Me.Button4.Size = New System.Drawing.Size(141, 24)
-        Me.Button4.TabIndex = 2
-        Me.Button4.Text = "GPS Statistics"
-        Me.Button4.UseVisualStyleBackColor = True
+        Me.GPSStatisticsButton.Location = New System.Drawing.Point(16, 78)
+        Me.GPSStatisticsButton.Name = "GPSStatisticsButton"
+        Me.GPSStatisticsButton.Size = New System.Drawing.Size(141, 24)
+        Me.GPSStatisticsButton.TabIndex = 2
+        Me.GPSStatisticsButton.Text = "GPS Statistics"
+        Me.GPSStatisticsButton.UseVisualStyleBackColor = True
         '
-        'Button2
+        'EventCountersButton
         '
-        Me.Button2.Location = New System.Drawing.Point(16, 49)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(141, 25)
-        Me.Button2.TabIndex = 1
-        Me.Button2.Text = "Event Counters"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.EventCountersButton.Location = New System.Drawing.Point(16, 49)
+        Me.EventCountersButton.Name = "EventCountersButton"
+        Me.EventCountersButton.Size = New System.Drawing.Size(141, 25)
+        Me.EventCountersButton.TabIndex = 1
+        Me.EventCountersButton.Text = "Event Counters"
+        Me.EventCountersButton.UseVisualStyleBackColor = True
         '
-        'Button1
+        'BasicStatisticsButton
         '
-        Me.Button1.Location = New System.Drawing.Point(16, 19)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(141, 27)
-        Me.Button1.TabIndex = 0
-        Me.Button1.Text = "Basic Statistics"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.BasicStatisticsButton.Location = New System.Drawing.Point(16, 19)
+        Me.BasicStatisticsButton.Name = "BasicStatisticsButton"
+        Me.BasicStatisticsButton.Size = New System.Drawing.Size(141, 27)
+        Me.BasicStatisticsButton.TabIndex = 0
+        Me.BasicStatisticsButton.Text = "Basic Statistics"
+        Me.BasicStatisticsButton.UseVisualStyleBackColor = True
         '
-        'GroupBox4
+        'StatusGroupBox
         '
-        Me.GroupBox4.BackColor = System.Drawing.SystemColors.Control
-        Me.GroupBox4.Controls.Add(Me.ProgressBar2)
-        Me.GroupBox4.Controls.Add(Me.StatusTextTop)
-        Me.HelpProvider1.SetHelpKeyword(Me.GroupBox4, "Radio Manager Status")
-        Me.HelpProvider1.SetHelpNavigator(Me.GroupBox4, System.Windows.Forms.HelpNavigator.Index)
-        Me.GroupBox4.Location = New System.Drawing.Point(456, 23)
-        Me.GroupBox4.Name = "GroupBox4"
-        Me.GroupBox4.Padding = New System.Windows.Forms.Padding(0)
-        Me.HelpProvider1.SetShowHelp(Me.GroupBox4, True)
-        Me.GroupBox4.Size = New System.Drawing.Size(318, 54)
-        Me.GroupBox4.TabIndex = 10
-        Me.GroupBox4.TabStop = False
-        Me.GroupBox4.Text = "Radio Manager Status"
+        Me.StatusGroupBox.BackColor = System.Drawing.SystemColors.Control
+        Me.StatusGroupBox.Controls.Add(Me.ProgressBar2)
+        Me.StatusGroupBox.Controls.Add(Me.StatusTextTop)
+        Me.HelpProvider1.SetHelpKeyword(Me.StatusGroupBox, "Radio Manager Status")
+        Me.HelpProvider1.SetHelpNavigator(Me.StatusGroupBox, System.Windows.Forms.HelpNavigator.Index)
+        Me.StatusGroupBox.Location = New System.Drawing.Point(456, 23)
+        Me.StatusGroupBox.Name = "StatusGroupBox"
+        Me.StatusGroupBox.Padding = New System.Windows.Forms.Padding(0)
+        Me.HelpProvider1.SetShowHelp(Me.StatusGroupBox, True)
+        Me.StatusGroupBox.Size = New System.Drawing.Size(318, 54)
+        Me.StatusGroupBox.TabIndex = 10
+        Me.StatusGroupBox.TabStop = False
+        Me.StatusGroupBox.Text = "Radio Manager Status"
         '
         'ProgressBar2
         '
@@ -2921,7 +2921,7 @@ Partial Class Manager
         '
         'MenuStrip2
         '
-        Me.MenuStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem1, Me.ViewMenuItem, Me.ToolStripMenuItem11})
+        Me.MenuStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileMenuItem, Me.ViewMenuItem, Me.HelpMenuItem})
         Me.MenuStrip2.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip2.Name = "MenuStrip2"
         Me.MenuStrip2.Padding = New System.Windows.Forms.Padding(7, 2, 0, 2)
@@ -2929,24 +2929,24 @@ Partial Class Manager
         Me.MenuStrip2.TabIndex = 12
         Me.MenuStrip2.Text = "MenuStrip2"
         '
-        'ToolStripMenuItem1
+        'FileMenuItem
         '
-        Me.ToolStripMenuItem1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem2, Me.ToolStripMenuItem3, Me.WMXMenuItem, Me.ToolStripMenuItem5, Me.ToolStripMenuItem6})
-        Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
-        Me.ToolStripMenuItem1.Size = New System.Drawing.Size(37, 20)
-        Me.ToolStripMenuItem1.Text = "&File"
+        Me.FileMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.LoadSetupMenuItem, Me.SaveSetupMenuItem, Me.WMXMenuItem, Me.UpdateFirmwareMenuItem, Me.ExitMenuItem})
+        Me.FileMenuItem.Name = "FileMenuItem"
+        Me.FileMenuItem.Size = New System.Drawing.Size(37, 20)
+        Me.FileMenuItem.Text = "&File"
         '
-        'ToolStripMenuItem2
+        'LoadSetupMenuItem
         '
-        Me.ToolStripMenuItem2.Name = "ToolStripMenuItem2"
-        Me.ToolStripMenuItem2.Size = New System.Drawing.Size(166, 22)
-        Me.ToolStripMenuItem2.Text = "Load Radio Setup"
+        Me.LoadSetupMenuItem.Name = "LoadSetupMenuItem"
+        Me.LoadSetupMenuItem.Size = New System.Drawing.Size(166, 22)
+        Me.LoadSetupMenuItem.Text = "Load Radio Setup"
         '
-        'ToolStripMenuItem3
+        'SaveSetupMenuItem
         '
-        Me.ToolStripMenuItem3.Name = "ToolStripMenuItem3"
-        Me.ToolStripMenuItem3.Size = New System.Drawing.Size(166, 22)
-        Me.ToolStripMenuItem3.Text = "Save Radio Setup"
+        Me.SaveSetupMenuItem.Name = "SaveSetupMenuItem"
+        Me.SaveSetupMenuItem.Size = New System.Drawing.Size(166, 22)
+        Me.SaveSetupMenuItem.Text = "Save Radio Setup"
         '
         'WMXMenuItem
         '
@@ -2954,42 +2954,42 @@ Partial Class Manager
         Me.WMXMenuItem.Size = New System.Drawing.Size(166, 22)
         Me.WMXMenuItem.Text = "WMX"
         '
-        'ToolStripMenuItem5
+        'UpdateFirmwareMenuItem
         '
-        Me.ToolStripMenuItem5.Name = "ToolStripMenuItem5"
-        Me.ToolStripMenuItem5.Size = New System.Drawing.Size(166, 22)
-        Me.ToolStripMenuItem5.Text = "Update Firmware"
+        Me.UpdateFirmwareMenuItem.Name = "UpdateFirmwareMenuItem"
+        Me.UpdateFirmwareMenuItem.Size = New System.Drawing.Size(166, 22)
+        Me.UpdateFirmwareMenuItem.Text = "Update Firmware"
         '
-        'ToolStripMenuItem6
+        'ExitMenuItem
         '
-        Me.ToolStripMenuItem6.Name = "ToolStripMenuItem6"
-        Me.ToolStripMenuItem6.Size = New System.Drawing.Size(166, 22)
-        Me.ToolStripMenuItem6.Text = "Exit"
+        Me.ExitMenuItem.Name = "ExitMenuItem"
+        Me.ExitMenuItem.Size = New System.Drawing.Size(166, 22)
+        Me.ExitMenuItem.Text = "Exit"
         '
         'ViewMenuItem
         '
-        Me.ViewMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem8, Me.ToolStripMenuItem9, Me.ToolStripMenuItem10, Me.DisplayParserTSMI})
+        Me.ViewMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BasicMenuItem, Me.ExpertMenuItem, Me.MyIPAddressMenuItem, Me.DisplayParserTSMI})
         Me.ViewMenuItem.Name = "ViewMenuItem"
         Me.ViewMenuItem.Size = New System.Drawing.Size(44, 20)
         Me.ViewMenuItem.Text = "View"
         '
-        'ToolStripMenuItem8
+        'BasicMenuItem
         '
-        Me.ToolStripMenuItem8.Name = "ToolStripMenuItem8"
-        Me.ToolStripMenuItem8.Size = New System.Drawing.Size(149, 22)
-        Me.ToolStripMenuItem8.Text = "Basic"
+        Me.BasicMenuItem.Name = "BasicMenuItem"
+        Me.BasicMenuItem.Size = New System.Drawing.Size(149, 22)
+        Me.BasicMenuItem.Text = "Basic"
         '
-        'ToolStripMenuItem9
+        'ExpertMenuItem
         '
-        Me.ToolStripMenuItem9.Name = "ToolStripMenuItem9"
-        Me.ToolStripMenuItem9.Size = New System.Drawing.Size(149, 22)
-        Me.ToolStripMenuItem9.Text = "Expert"
+        Me.ExpertMenuItem.Name = "ExpertMenuItem"
+        Me.ExpertMenuItem.Size = New System.Drawing.Size(149, 22)
+        Me.ExpertMenuItem.Text = "Expert"
         '
-        'ToolStripMenuItem10
+        'MyIPAddressMenuItem
         '
-        Me.ToolStripMenuItem10.Name = "ToolStripMenuItem10"
-        Me.ToolStripMenuItem10.Size = New System.Drawing.Size(149, 22)
-        Me.ToolStripMenuItem10.Text = "My IP Address"
+        Me.MyIPAddressMenuItem.Name = "MyIPAddressMenuItem"
+        Me.MyIPAddressMenuItem.Size = New System.Drawing.Size(149, 22)
+        Me.MyIPAddressMenuItem.Text = "My IP Address"
         '
         'DisplayParserTSMI
         '
@@ -2997,12 +2997,12 @@ Partial Class Manager
         Me.DisplayParserTSMI.Size = New System.Drawing.Size(149, 22)
         Me.DisplayParserTSMI.Text = "Display Parser"
         '
-        'ToolStripMenuItem11
+        'HelpMenuItem
         '
-        Me.ToolStripMenuItem11.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.HelpContentsMenuItem, Me.ToolStripSeparator1, Me.ToolStripMenuItem14})
-        Me.ToolStripMenuItem11.Name = "ToolStripMenuItem11"
-        Me.ToolStripMenuItem11.Size = New System.Drawing.Size(44, 20)
-        Me.ToolStripMenuItem11.Text = "&Help"
+        Me.HelpMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.HelpContentsMenuItem, Me.ToolStripSeparator1, Me.AboutMenuItem})
+        Me.HelpMenuItem.Name = "HelpMenuItem"
+        Me.HelpMenuItem.Size = New System.Drawing.Size(44, 20)
+        Me.HelpMenuItem.Text = "&Help"
         '
         'HelpContentsMenuItem
         '
@@ -3015,11 +3015,11 @@ Partial Class Manager
         Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
         Me.ToolStripSeparator1.Size = New System.Drawing.Size(119, 6)
         '
-        'ToolStripMenuItem14
+        'AboutMenuItem
         '
-        Me.ToolStripMenuItem14.Name = "ToolStripMenuItem14"
-        Me.ToolStripMenuItem14.Size = New System.Drawing.Size(122, 22)
-        Me.ToolStripMenuItem14.Text = "&About..."
+        Me.AboutMenuItem.Name = "AboutMenuItem"
+        Me.AboutMenuItem.Size = New System.Drawing.Size(122, 22)
+        Me.AboutMenuItem.Text = "&About..."
         '
         'TimeLabel
         '
@@ -3056,7 +3056,7 @@ Partial Class Manager
         Me.Controls.Add(Me.TimeLabel)
         Me.Controls.Add(Me.MenuStrip2)
         Me.Controls.Add(Me.QueueSize)
-        Me.Controls.Add(Me.GroupBox4)
+        Me.Controls.Add(Me.StatusGroupBox)
         Me.Controls.Add(Me.Interaction)
         Me.Controls.Add(Me.InfoBox)
         Me.Controls.Add(Me.ButtonBox)
@@ -3150,8 +3150,8 @@ Partial Class Manager
         Me.GroupBox1.PerformLayout()
         CType(Me.TestChannel, System.ComponentModel.ISupportInitialize).EndInit()
         Me.RetrieveGroup.ResumeLayout(False)
-        Me.GroupBox4.ResumeLayout(False)
-        Me.GroupBox4.PerformLayout()
+        Me.StatusGroupBox.ResumeLayout(False)
+        Me.StatusGroupBox.PerformLayout()
         Me.MenuStrip2.ResumeLayout(False)
         Me.MenuStrip2.PerformLayout()
         Me.ResumeLayout(False)

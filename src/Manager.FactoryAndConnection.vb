@@ -2,7 +2,7 @@ Partial Public Class Manager
     Inherits System.Windows.Forms.Form
 
 
-    Private Sub Button6_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
+    Private Sub FactoryReadButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FactoryReadButton.Click
         ' The terminal is cleared, then the current factory values are queried in this order. The
         ' queries are sent only in command mode.
         TerminalWindow.Text = ""
@@ -88,7 +88,7 @@ Partial Public Class Manager
         End If
     End Sub
 
-    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
+    Private Sub ATSVbutton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ATSVbutton.Click
         If MyCommPipe.Connected = False Then Exit Sub
         ' The save is marked done once the command is queued, not when the radio replies.
         PutInCommandQueue("ATSV", "")
@@ -113,19 +113,19 @@ Partial Public Class Manager
         CarrierDetectThreshold.Enabled = False
     End Sub
 
-    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
+    Private Sub PO10Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PO10Button.Click
         If MyCommPipe.Connected Then
             PutInCommandQueue("ATPO", "10")
         End If
     End Sub
 
-    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
+    Private Sub PO100Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PO100Button.Click
         If MyCommPipe.Connected Then
             PutInCommandQueue("ATPO", "100")
         End If
     End Sub
 
-    Private Sub GroupBox4_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupBox4.Enter
+    Private Sub StatusGroupBox_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusGroupBox.Enter
         Try
             ' Logs of two characters or fewer are not shown.
             If ErrorLog.Length > 2 Then
@@ -627,7 +627,7 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub Button10_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
+    Private Sub Minus70dBmButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Minus70dBmButton.Click
         ' These test commands need SHIFT held, a connection, and no transmission in progress.
         If My.Computer.Keyboard.ShiftKeyDown() = False Then Exit Sub ' Require SHIFT key to be pressed
         If MyCommPipe.Connected = False Then Exit Sub
@@ -637,7 +637,7 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
+    Private Sub Minus100dBmButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Minus100dBmButton.Click
         If My.Computer.Keyboard.ShiftKeyDown() = False Then Exit Sub ' Require SHIFT key to be pressed
         If MyCommPipe.Connected = False Then Exit Sub
         If RadioIsTransmitting Then Exit Sub
@@ -669,16 +669,16 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub Button10_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.DoubleClick
+    Private Sub Minus70dBmButton_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Minus70dBmButton.DoubleClick
 
     End Sub
 
-    Private Sub Button11_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.DoubleClick
+    Private Sub Minus100dBmButton_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Minus100dBmButton.DoubleClick
 
 
     End Sub
 
-    Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
+    Private Sub TechTableButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TechTableButton.Click
         DefaultValues.Show()
     End Sub
 
@@ -708,10 +708,10 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
+    Private Sub TXPreambleButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TXPreambleButton.Click
         If MyCommPipe.Connected Then
             PutInCommandQueue("ATTD", "8")
-            ' While this flag stays set, Button10 and Button11 do nothing.
+            ' While this flag stays set, Minus70dBmButton and Minus100dBmButton do nothing.
             RadioIsTransmitting = True
             UnkeyButton.BackColor = Color.Red
         End If
@@ -756,7 +756,7 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
+    Private Sub SendAllButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SendAllButton.Click
         Call StoreFrequencies(True)
     End Sub
 

@@ -4,11 +4,11 @@ Partial Class Manager
     Friend WithEvents RepeaterGrid As System.Windows.Forms.DataGridView
     Friend WithEvents InteractionTab As System.Windows.Forms.TabPage
     Friend WithEvents RetrieveGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents Button4 As System.Windows.Forms.Button
-    Friend WithEvents Button2 As System.Windows.Forms.Button
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents GPSStatisticsButton As System.Windows.Forms.Button
+    Friend WithEvents EventCountersButton As System.Windows.Forms.Button
+    Friend WithEvents BasicStatisticsButton As System.Windows.Forms.Button
     Friend WithEvents SerTimeoutUnits As System.Windows.Forms.Label
-    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents DefaultsButton As System.Windows.Forms.Button
     Friend WithEvents Update9 As System.Windows.Forms.CheckBox
     Friend WithEvents StopBitsUD As System.Windows.Forms.NumericUpDown
     Friend WithEvents AutoDetect As System.Windows.Forms.CheckBox
@@ -24,7 +24,7 @@ Partial Class Manager
     Friend WithEvents FactoryBox As System.Windows.Forms.GroupBox
     Friend WithEvents TXsquarebutton As System.Windows.Forms.Button
     Friend WithEvents CWbutton As System.Windows.Forms.Button
-    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents TXRandomButton As System.Windows.Forms.Button
     Friend WithEvents UnkeyButton As System.Windows.Forms.Button
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents TXfreq As System.Windows.Forms.Label
@@ -37,16 +37,16 @@ Partial Class Manager
     Friend WithEvents HighBalance As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label34 As System.Windows.Forms.Label
     Friend WithEvents Balance As System.Windows.Forms.NumericUpDown
-    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents FactoryReadButton As System.Windows.Forms.Button
     Friend WithEvents Label38 As System.Windows.Forms.Label
     Friend WithEvents modulation As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label37 As System.Windows.Forms.Label
     Friend WithEvents FreqOffset As System.Windows.Forms.NumericUpDown
-    Friend WithEvents Button7 As System.Windows.Forms.Button
+    Friend WithEvents ATSVbutton As System.Windows.Forms.Button
     Friend WithEvents Label39 As System.Windows.Forms.Label
     Friend WithEvents CarrierDetectThreshold As System.Windows.Forms.NumericUpDown
-    Friend WithEvents Button8 As System.Windows.Forms.Button
-    Friend WithEvents Button9 As System.Windows.Forms.Button
+    Friend WithEvents PO10Button As System.Windows.Forms.Button
+    Friend WithEvents PO100Button As System.Windows.Forms.Button
     Friend WithEvents Label40 As System.Windows.Forms.Label
     Friend WithEvents RSSIval As System.Windows.Forms.TextBox
     Friend WithEvents BandScopeButton As System.Windows.Forms.Button

@@ -101,12 +101,12 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub ToolStripMenuItem9_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem9.Click
+    Private Sub ExpertMenuItem_Click(sender As Object, e As EventArgs) Handles ExpertMenuItem.Click
         ProgramOperation = viewMODES.EXPERT
         ChangeProgramMode()
     End Sub
 
-    Private Sub ToolStripMenuItem8_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem8.Click
+    Private Sub BasicMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BasicMenuItem.Click
 
         ProgramOperation = viewMODES.BASIC
         ChangeProgramMode()
@@ -115,7 +115,7 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub ToolStripMenuItem10_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem10.Click
+    Private Sub MyIPAddressMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyIPAddressMenuItem.Click
         Try
             Dim tmpstr As String = ""
             Dim tmpal As ArrayList = New ArrayList
@@ -130,7 +130,7 @@ Partial Public Class Manager
         End Try
     End Sub
 
-    Private Sub ToolStripMenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem2.Click
+    Private Sub LoadSetupMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LoadSetupMenuItem.Click
         OpenFileDialog1.AddExtension = True
         OpenFileDialog1.DefaultExt = "rdax"
         OpenFileDialog1.Title = "Load Radio Setup Information"
@@ -154,7 +154,7 @@ Partial Public Class Manager
         End If
 
     End Sub
-    Private Sub ToolStripMenuItem3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem3.Click
+    Private Sub SaveSetupMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveSetupMenuItem.Click
         'Save a radiosetup file
         Try
             SaveSetup(CurrentRadio)
@@ -268,7 +268,7 @@ Partial Public Class Manager
 
 
     End Sub
-    Private Sub ToolStripMenuItem5_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem5.Click
+    Private Sub UpdateFirmwareMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles UpdateFirmwareMenuItem.Click
         Dim valid As Boolean = False
         Dim shownotvalid As Boolean = False
         Try
@@ -317,7 +317,7 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub ToolStripMenuItem6_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem6.Click
+    Private Sub ExitMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExitMenuItem.Click
         'Exit program
         Try
             Me.Close()
@@ -325,7 +325,7 @@ Partial Public Class Manager
         End Try
     End Sub
 
-    Private Sub ToolStripMenuItem14_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem14.Click
+    Private Sub AboutMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboutMenuItem.Click
         AboutBox1.Show()
     End Sub
 
@@ -419,24 +419,24 @@ Partial Public Class Manager
         End Try
     End Sub
 
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
+    Private Sub FileMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileMenuItem.Click
 
     End Sub
 
-    Private Sub ToolStripMenuItem1_DropDownOpened(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.DropDownOpened
+    Private Sub FileMenuItem_DropDownOpened(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileMenuItem.DropDownOpened
         Try
-            ' Items are looked up by name. If "ToolStripMenuItem5" is not found, nothing below
+            ' Items are looked up by name. If "UpdateFirmwareMenuItem" is not found, nothing below
             ' runs and visibility stays as it was.
-            If ToolStripMenuItem1.DropDownItems.Item("ToolStripMenuItem5") Is Nothing Then Exit Sub
+            If FileMenuItem.DropDownItems.Item("UpdateFirmwareMenuItem") Is Nothing Then Exit Sub
             ' In basic view the expert-only items are hidden. Enabling further depends on the
             ' connection.
             WMXMenuItem.Visible = (ProgramOperation = viewMODES.EXPERT)
-            ToolStripMenuItem1.DropDownItems.Item("ToolStripMenuItem5").Visible = (ProgramOperation = viewMODES.EXPERT)
+            FileMenuItem.DropDownItems.Item("UpdateFirmwareMenuItem").Visible = (ProgramOperation = viewMODES.EXPERT)
             ViewMenuItem.DropDownItems.Item("DisplayParserTSMI").Visible = (ProgramOperation = viewMODES.EXPERT)
             If (MyCommPipe.Connected) Then
-                ToolStripMenuItem1.DropDownItems.Item("ToolStripMenuItem5").Enabled = True
+                FileMenuItem.DropDownItems.Item("UpdateFirmwareMenuItem").Enabled = True
             Else
-                ToolStripMenuItem1.DropDownItems.Item("ToolStripMenuItem5").Enabled = False
+                FileMenuItem.DropDownItems.Item("UpdateFirmwareMenuItem").Enabled = False
             End If
         Catch ex As Exception
 
@@ -477,10 +477,10 @@ Partial Public Class Manager
         Try
             ' Same expert-only rule as the tools menu, applied when the view menu opens.
             If (ProgramOperation = viewMODES.EXPERT) Then
-                ToolStripMenuItem1.DropDownItems.Item("ToolStripMenuItem5").Visible = True
+                FileMenuItem.DropDownItems.Item("UpdateFirmwareMenuItem").Visible = True
                 ViewMenuItem.DropDownItems.Item("DisplayParserTSMI").Visible = True
             Else
-                ToolStripMenuItem1.DropDownItems.Item("ToolStripMenuItem5").Visible = False
+                FileMenuItem.DropDownItems.Item("UpdateFirmwareMenuItem").Visible = False
                 ViewMenuItem.DropDownItems.Item("DisplayParserTSMI").Visible = False
             End If
 

@@ -399,7 +399,7 @@ Partial Public Class Manager
         Update9.Checked = True
     End Sub
 
-    Private Sub Button5_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
+    Private Sub DefaultsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DefaultsButton.Click
         Dim fname As String
         Try
             fname = ModelNumBox.SelectedItem.ToString
@@ -452,7 +452,7 @@ Partial Public Class Manager
     Private Sub Update9_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Update9.CheckedChanged
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub EventCountersButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EventCountersButton.Click
 
         TerminalWindow.Clear()
         MyTerminal.Clear()
@@ -462,7 +462,7 @@ Partial Public Class Manager
         Subs.PutInCommandQueue("Stat 2", "")
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+    Private Sub GPSStatisticsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GPSStatisticsButton.Click
 
         TerminalWindow.Clear()
         MyTerminal.Clear()
@@ -470,7 +470,7 @@ Partial Public Class Manager
         Subs.PutInCommandQueue("Stat 1", "")
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub BasicStatisticsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BasicStatisticsButton.Click
         TerminalWindow.Clear()
         MyTerminal.Clear()
         Subs.FlushQueue()
@@ -664,7 +664,7 @@ Partial Public Class Manager
     End Sub
 
 
-    Private Sub Button3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+    Private Sub TXRandomButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TXRandomButton.Click
         ' Each test button queues ATTD with its own argument and only while connected. The red
         ' Unkey button is the on-screen sign that a transmission was started.
         If MyCommPipe.Connected Then

@@ -28,8 +28,8 @@ Partial Class SerialViewer
         Me.DataGridViewTX = New System.Windows.Forms.DataGridView()
         Me.GroupBox2 = New System.Windows.Forms.GroupBox()
         Me.DataGridViewRX = New System.Windows.Forms.DataGridView()
-        Me.Button1 = New System.Windows.Forms.Button()
-        Me.Button2 = New System.Windows.Forms.Button()
+        Me.ClearButton = New System.Windows.Forms.Button()
+        Me.PauseButton = New System.Windows.Forms.Button()
         Me.PausedLabel = New System.Windows.Forms.Label()
         Me.TXbox.SuspendLayout()
         CType(Me.DataGridViewTX, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -96,23 +96,23 @@ Partial Class SerialViewer
         Me.DataGridViewRX.Size = New System.Drawing.Size(734, 85)
         Me.DataGridViewRX.TabIndex = 0
         '
-        'Button1
+        'ClearButton
         '
-        Me.Button1.Location = New System.Drawing.Point(8, 233)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(115, 30)
-        Me.Button1.TabIndex = 2
-        Me.Button1.Text = "Clear Data"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.ClearButton.Location = New System.Drawing.Point(8, 233)
+        Me.ClearButton.Name = "ClearButton"
+        Me.ClearButton.Size = New System.Drawing.Size(115, 30)
+        Me.ClearButton.TabIndex = 2
+        Me.ClearButton.Text = "Clear Data"
+        Me.ClearButton.UseVisualStyleBackColor = True
         '
-        'Button2
+        'PauseButton
         '
-        Me.Button2.Location = New System.Drawing.Point(155, 234)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(122, 29)
-        Me.Button2.TabIndex = 3
-        Me.Button2.Text = "Pause Data Viewer"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.PauseButton.Location = New System.Drawing.Point(155, 234)
+        Me.PauseButton.Name = "PauseButton"
+        Me.PauseButton.Size = New System.Drawing.Size(122, 29)
+        Me.PauseButton.TabIndex = 3
+        Me.PauseButton.Text = "Pause Data Viewer"
+        Me.PauseButton.UseVisualStyleBackColor = True
         '
         'PausedLabel
         '
@@ -130,8 +130,8 @@ Partial Class SerialViewer
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(752, 275)
         Me.Controls.Add(Me.PausedLabel)
-        Me.Controls.Add(Me.Button2)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.PauseButton)
+        Me.Controls.Add(Me.ClearButton)
         Me.Controls.Add(Me.GroupBox2)
         Me.Controls.Add(Me.TXbox)
         Me.Name = "SerialViewer"
@@ -148,7 +148,7 @@ Partial Class SerialViewer
     Friend WithEvents DataGridViewTX As System.Windows.Forms.DataGridView
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Friend WithEvents DataGridViewRX As System.Windows.Forms.DataGridView
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents ClearButton As System.Windows.Forms.Button
+    Friend WithEvents PauseButton As System.Windows.Forms.Button
     Friend WithEvents PausedLabel As System.Windows.Forms.Label
 End Class

@@ -133,7 +133,7 @@ Public Class SerialViewer
         End If
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles Button1.Click
+    Private Sub ClearButton_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles ClearButton.Click
         'clear cells and change cell back ground color
         For i As Integer = 0 To MAX_COLS Step 1
             DataGridViewTX.Rows(0).Cells(i).Value = ""
@@ -150,7 +150,7 @@ Public Class SerialViewer
         CurrentTxCol = 0
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles Button2.Click
+    Private Sub PauseButton_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles PauseButton.Click
         'toggle pause variable
         If Pause = True Then
             Pause = False

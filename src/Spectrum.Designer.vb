@@ -32,7 +32,7 @@ Partial Class Spectrum
         Me.MinLabel = New System.Windows.Forms.Label()
         Me.MaxLabel = New System.Windows.Forms.Label()
         Me.Display = New System.Windows.Forms.Panel()
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.StartButton = New System.Windows.Forms.Button()
         Me.NumberOfFreq = New System.Windows.Forms.NumericUpDown()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.CenterFreq = New System.Windows.Forms.MaskedTextBox()
@@ -146,14 +146,14 @@ Partial Class Spectrum
         Me.Display.Size = New System.Drawing.Size(259, 163)
         Me.Display.TabIndex = 0
         '
-        'Button1
+        'StartButton
         '
-        Me.Button1.Location = New System.Drawing.Point(247, 245)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(100, 45)
-        Me.Button1.TabIndex = 2
-        Me.Button1.Text = "Start"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.StartButton.Location = New System.Drawing.Point(247, 245)
+        Me.StartButton.Name = "StartButton"
+        Me.StartButton.Size = New System.Drawing.Size(100, 45)
+        Me.StartButton.TabIndex = 2
+        Me.StartButton.Text = "Start"
+        Me.StartButton.UseVisualStyleBackColor = True
         '
         'NumberOfFreq
         '
@@ -290,7 +290,7 @@ Partial Class Spectrum
         Me.Controls.Add(Me.CenterFreq)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.NumberOfFreq)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.StartButton)
         Me.Controls.Add(Me.GroupBox1)
         Me.Name = "Spectrum"
         Me.Text = "Band Scope"
@@ -304,7 +304,7 @@ Partial Class Spectrum
     End Sub
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents Display As System.Windows.Forms.Panel
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents StartButton As System.Windows.Forms.Button
     Friend WithEvents NumberOfFreq As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents MinLabel As System.Windows.Forms.Label

@@ -204,16 +204,16 @@ Public Class Spectrum
     ''' <summary>
     ''' Both start and stop reset the scan to the first point.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub StartButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartButton.Click
         CurrentReadingIndex = 0
         Manager.RSSIval.Tag = False
         SpecAnTimer = 0
         If Not Running Then
-            Button1.Text = "Stop"
+            StartButton.Text = "Stop"
             Running = True
             SAtimer.Enabled = True
         Else
-            Button1.Text = "Start"
+            StartButton.Text = "Start"
             Running = False
             SAtimer.Enabled = False
         End If
@@ -233,7 +233,7 @@ Public Class Spectrum
             SpanStep = 0
         End Try
         If Running Then
-            Button1.Text = "Stop"
+            StartButton.Text = "Stop"
             ' Each point is requested only once. The flag is cleared when a reading arrives, on
             ' timeout, or when the scan wraps to slot 0.
             If Not SAdisplay(CurrentReadingIndex).Requesed Then
@@ -294,7 +294,7 @@ Public Class Spectrum
             End If
         Else
             SpecAnTimer = 0
-            Button1.Text = "Start"
+            StartButton.Text = "Start"
         End If
         ' On wrap, slot 0 is cleared so the next tick requests it again.
         If CurrentReadingIndex >= NumberOfFreq.Value Then

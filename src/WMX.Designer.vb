@@ -39,16 +39,16 @@ Partial Class WMX
         Me.CommandList = New System.Windows.Forms.ComboBox
         Me.SendButton = New System.Windows.Forms.Button
         Me.GroupBox2 = New System.Windows.Forms.GroupBox
-        Me.TextBox1 = New System.Windows.Forms.TextBox
-        Me.GroupBox1 = New System.Windows.Forms.GroupBox
+        Me.MessageText = New System.Windows.Forms.TextBox
+        Me.FrameTypeGroup = New System.Windows.Forms.GroupBox
         Me.FrameFormat = New System.Windows.Forms.ComboBox
         Me.BinaryDebugCheck = New System.Windows.Forms.CheckBox
         Me.Label1 = New System.Windows.Forms.Label
         Me.DestinationBox = New System.Windows.Forms.MaskedTextBox
-        Me.GroupBox6 = New System.Windows.Forms.GroupBox
+        Me.ErrorsGroup = New System.Windows.Forms.GroupBox
         Me.ErrCount = New System.Windows.Forms.Label
-        Me.Button2 = New System.Windows.Forms.Button
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.ClearButton = New System.Windows.Forms.Button
+        Me.ExitButton = New System.Windows.Forms.Button
         Me.GroupBox5 = New System.Windows.Forms.GroupBox
         Me.RxMessageView = New System.Windows.Forms.DataGridView
         Me.GroupBox4 = New System.Windows.Forms.GroupBox
@@ -64,8 +64,8 @@ Partial Class WMX
         Me.AutoWMX.SuspendLayout()
         CType(Me.AutoInterval, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.GroupBox2.SuspendLayout()
-        Me.GroupBox1.SuspendLayout()
-        Me.GroupBox6.SuspendLayout()
+        Me.FrameTypeGroup.SuspendLayout()
+        Me.ErrorsGroup.SuspendLayout()
         Me.GroupBox5.SuspendLayout()
         CType(Me.RxMessageView, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.GroupBox4.SuspendLayout()
@@ -85,9 +85,9 @@ Partial Class WMX
         '
         'SplitContainer1.Panel2
         '
-        Me.SplitContainer1.Panel2.Controls.Add(Me.GroupBox6)
-        Me.SplitContainer1.Panel2.Controls.Add(Me.Button2)
-        Me.SplitContainer1.Panel2.Controls.Add(Me.Button1)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.ErrorsGroup)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.ClearButton)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.ExitButton)
         Me.SplitContainer1.Panel2.Controls.Add(Me.GroupBox5)
         Me.SplitContainer1.Panel2.Controls.Add(Me.GroupBox4)
         Me.SplitContainer1.Panel2.Controls.Add(Me.GroupBox3)
@@ -102,7 +102,7 @@ Partial Class WMX
         Me.IDgroup.Controls.Add(Me.CommandList)
         Me.IDgroup.Controls.Add(Me.SendButton)
         Me.IDgroup.Controls.Add(Me.GroupBox2)
-        Me.IDgroup.Controls.Add(Me.GroupBox1)
+        Me.IDgroup.Controls.Add(Me.FrameTypeGroup)
         Me.IDgroup.Dock = System.Windows.Forms.DockStyle.Fill
         Me.IDgroup.Location = New System.Drawing.Point(0, 0)
         Me.IDgroup.Name = "IDgroup"
@@ -240,7 +240,7 @@ Partial Class WMX
         '
         'GroupBox2
         '
-        Me.GroupBox2.Controls.Add(Me.TextBox1)
+        Me.GroupBox2.Controls.Add(Me.MessageText)
         Me.GroupBox2.Location = New System.Drawing.Point(168, 8)
         Me.GroupBox2.Name = "GroupBox2"
         Me.GroupBox2.Size = New System.Drawing.Size(335, 73)
@@ -248,27 +248,27 @@ Partial Class WMX
         Me.GroupBox2.TabStop = False
         Me.GroupBox2.Text = "Message or Data to send"
         '
-        'TextBox1
+        'MessageText
         '
-        Me.TextBox1.Dock = System.Windows.Forms.DockStyle.Top
-        Me.TextBox1.Location = New System.Drawing.Point(3, 16)
-        Me.TextBox1.Multiline = True
-        Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.Size = New System.Drawing.Size(329, 55)
-        Me.TextBox1.TabIndex = 4
+        Me.MessageText.Dock = System.Windows.Forms.DockStyle.Top
+        Me.MessageText.Location = New System.Drawing.Point(3, 16)
+        Me.MessageText.Multiline = True
+        Me.MessageText.Name = "MessageText"
+        Me.MessageText.Size = New System.Drawing.Size(329, 55)
+        Me.MessageText.TabIndex = 4
         '
-        'GroupBox1
+        'FrameTypeGroup
         '
-        Me.GroupBox1.Controls.Add(Me.FrameFormat)
-        Me.GroupBox1.Controls.Add(Me.BinaryDebugCheck)
-        Me.GroupBox1.Controls.Add(Me.Label1)
-        Me.GroupBox1.Controls.Add(Me.DestinationBox)
-        Me.GroupBox1.Location = New System.Drawing.Point(9, 16)
-        Me.GroupBox1.Name = "GroupBox1"
-        Me.GroupBox1.Size = New System.Drawing.Size(153, 170)
-        Me.GroupBox1.TabIndex = 2
-        Me.GroupBox1.TabStop = False
-        Me.GroupBox1.Text = "Type of WMX Frame"
+        Me.FrameTypeGroup.Controls.Add(Me.FrameFormat)
+        Me.FrameTypeGroup.Controls.Add(Me.BinaryDebugCheck)
+        Me.FrameTypeGroup.Controls.Add(Me.Label1)
+        Me.FrameTypeGroup.Controls.Add(Me.DestinationBox)
+        Me.FrameTypeGroup.Location = New System.Drawing.Point(9, 16)
+        Me.FrameTypeGroup.Name = "FrameTypeGroup"
+        Me.FrameTypeGroup.Size = New System.Drawing.Size(153, 170)
+        Me.FrameTypeGroup.TabIndex = 2
+        Me.FrameTypeGroup.TabStop = False
+        Me.FrameTypeGroup.Text = "Type of WMX Frame"
         '
         'FrameFormat
         '
@@ -305,16 +305,16 @@ Partial Class WMX
         Me.DestinationBox.TabIndex = 2
         Me.DestinationBox.Text = "0"
         '
-        'GroupBox6
+        'ErrorsGroup
         '
-        Me.GroupBox6.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.GroupBox6.Controls.Add(Me.ErrCount)
-        Me.GroupBox6.Location = New System.Drawing.Point(249, 301)
-        Me.GroupBox6.Name = "GroupBox6"
-        Me.GroupBox6.Size = New System.Drawing.Size(99, 35)
-        Me.GroupBox6.TabIndex = 2
-        Me.GroupBox6.TabStop = False
-        Me.GroupBox6.Text = "WMX Errors"
+        Me.ErrorsGroup.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.ErrorsGroup.Controls.Add(Me.ErrCount)
+        Me.ErrorsGroup.Location = New System.Drawing.Point(249, 301)
+        Me.ErrorsGroup.Name = "ErrorsGroup"
+        Me.ErrorsGroup.Size = New System.Drawing.Size(99, 35)
+        Me.ErrorsGroup.TabIndex = 2
+        Me.ErrorsGroup.TabStop = False
+        Me.ErrorsGroup.Text = "WMX Errors"
         '
         'ErrCount
         '
@@ -325,25 +325,25 @@ Partial Class WMX
         Me.ErrCount.TabIndex = 0
         Me.ErrCount.Text = "WMXrxcount"
         '
-        'Button2
+        'ClearButton
         '
-        Me.Button2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button2.Location = New System.Drawing.Point(375, 310)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(45, 24)
-        Me.Button2.TabIndex = 4
-        Me.Button2.Text = "Clear"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.ClearButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ClearButton.Location = New System.Drawing.Point(375, 310)
+        Me.ClearButton.Name = "ClearButton"
+        Me.ClearButton.Size = New System.Drawing.Size(45, 24)
+        Me.ClearButton.TabIndex = 4
+        Me.ClearButton.Text = "Clear"
+        Me.ClearButton.UseVisualStyleBackColor = True
         '
-        'Button1
+        'ExitButton
         '
-        Me.Button1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button1.Location = New System.Drawing.Point(442, 308)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(67, 28)
-        Me.Button1.TabIndex = 3
-        Me.Button1.Text = "Exit"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.ExitButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ExitButton.Location = New System.Drawing.Point(442, 308)
+        Me.ExitButton.Name = "ExitButton"
+        Me.ExitButton.Size = New System.Drawing.Size(67, 28)
+        Me.ExitButton.TabIndex = 3
+        Me.ExitButton.Text = "Exit"
+        Me.ExitButton.UseVisualStyleBackColor = True
         '
         'GroupBox5
         '
@@ -430,10 +430,10 @@ Partial Class WMX
         CType(Me.AutoInterval, System.ComponentModel.ISupportInitialize).EndInit()
         Me.GroupBox2.ResumeLayout(False)
         Me.GroupBox2.PerformLayout()
-        Me.GroupBox1.ResumeLayout(False)
-        Me.GroupBox1.PerformLayout()
-        Me.GroupBox6.ResumeLayout(False)
-        Me.GroupBox6.PerformLayout()
+        Me.FrameTypeGroup.ResumeLayout(False)
+        Me.FrameTypeGroup.PerformLayout()
+        Me.ErrorsGroup.ResumeLayout(False)
+        Me.ErrorsGroup.PerformLayout()
         Me.GroupBox5.ResumeLayout(False)
         CType(Me.RxMessageView, System.ComponentModel.ISupportInitialize).EndInit()
         Me.GroupBox4.ResumeLayout(False)
@@ -445,10 +445,10 @@ Partial Class WMX
     End Sub
     Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
     Friend WithEvents IDgroup As System.Windows.Forms.GroupBox
-    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents FrameTypeGroup As System.Windows.Forms.GroupBox
     Friend WithEvents SendButton As System.Windows.Forms.Button
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
-    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents MessageText As System.Windows.Forms.TextBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents DestinationBox As System.Windows.Forms.MaskedTextBox
     Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
@@ -458,12 +458,12 @@ Partial Class WMX
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
     Friend WithEvents RxMessageView As System.Windows.Forms.DataGridView
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents ExitButton As System.Windows.Forms.Button
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents CommandList As System.Windows.Forms.ComboBox
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents ClearButton As System.Windows.Forms.Button
     Friend WithEvents BinaryDebugCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents ErrorsGroup As System.Windows.Forms.GroupBox
     Friend WithEvents ErrCount As System.Windows.Forms.Label
     Friend WithEvents AutoWMX As System.Windows.Forms.GroupBox
     Friend WithEvents Label5 As System.Windows.Forms.Label

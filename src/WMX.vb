@@ -627,17 +627,17 @@ Public Class WMX
             Select Case FrameFormat.SelectedItem
                 Case WMX_MFT_DataTXNA.Text
                     Mssg.ControlByte = CByte(WMX_MFT_DataTXNA.value)
-                    Mssg.ByteCount = CStr(TextBox1.Text.Length)
-                    Mssg.DataBytes = BinaryEncodeWMX(TextBox1.Text.ToArray, Mssg.ByteCount)
+                    Mssg.ByteCount = CStr(MessageText.Text.Length)
+                    Mssg.DataBytes = BinaryEncodeWMX(MessageText.Text.ToArray, Mssg.ByteCount)
 
                 Case WMX_MFT_CMD_NA.Text
                     Mssg.ControlByte = CByte(WMX_MFT_CMD_NA.value)
-                    Mssg.ByteCount = CStr(TextBox1.Text.Length)
-                    Mssg.DataBytes = BinaryEncodeWMX(TextBox1.Text.ToArray, Mssg.ByteCount)
+                    Mssg.ByteCount = CStr(MessageText.Text.Length)
+                    Mssg.DataBytes = BinaryEncodeWMX(MessageText.Text.ToArray, Mssg.ByteCount)
 
                 Case WMX_MFT_RAWTX.Text
                     Mssg.ControlByte = CByte(WMX_MFT_RAWTX.value)
-                    Mssg.ByteCount = CStr(HexTextToBinary(TextBox1.Text, TinyArray))
+                    Mssg.ByteCount = CStr(HexTextToBinary(MessageText.Text, TinyArray))
                     Mssg.Group = 0
                     Mssg.DataBytes = BinaryEncodeWMX(TinyArray, Mssg.ByteCount)
 
@@ -645,7 +645,7 @@ Public Class WMX
 
             End Select
 
-            If InStr(TextBox1.Text, "QSIZE") > 0 Then   ' Fake the Modem Number transmission
+            If InStr(MessageText.Text, "QSIZE") > 0 Then   ' Fake the Modem Number transmission
                 Mssg.Destination = "0"
             Else
                 Mssg.Destination = DestinationBox.Text
@@ -752,19 +752,19 @@ Public Class WMX
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub ExitButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitButton.Click
         Me.Hide()
     End Sub
 
     Private Sub CommandList_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CommandList.MouseDown
         Try
             If InStr(CommandList.Text, ",") > 1 Then
-                TextBox1.Text = Trim(Strings.Left(CommandList.Text, InStr(CommandList.Text, ",") - 1))
+                MessageText.Text = Trim(Strings.Left(CommandList.Text, InStr(CommandList.Text, ",") - 1))
             Else
-                TextBox1.Text = ""
+                MessageText.Text = ""
             End If
         Catch ex As Exception
-            TextBox1.Text = ""
+            MessageText.Text = ""
         End Try
 
     End Sub
@@ -773,16 +773,16 @@ Public Class WMX
 
             If InStr(CommandList.Text, ",") > 1 Then
 
-                TextBox1.Text = Strings.Left(CommandList.Text, InStr(CommandList.Text, ",") - 1)
+                MessageText.Text = Strings.Left(CommandList.Text, InStr(CommandList.Text, ",") - 1)
             Else
-                TextBox1.Text = ""
+                MessageText.Text = ""
             End If
         Catch ex As Exception
-            TextBox1.Text = ""
+            MessageText.Text = ""
         End Try
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub ClearButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearButton.Click
         RxMessageView.Rows.Clear()
         RxMessageCount = 0
         For I As Integer = 0 To MAX_ID_DECVAL
@@ -798,17 +798,17 @@ Public Class WMX
         End If
     End Sub
 
-    Private Sub TextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
+    Private Sub MessageText_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MessageText.KeyDown
         If e.KeyCode = Keys.F2 Then
-            TextBox1.Text = "Binary Test: 1" & Chr(1) & "2" & Chr(2) & "3" & Chr(3) & "4" & Chr(4) & "0xff" & Chr(255) & "End"
+            MessageText.Text = "Binary Test: 1" & Chr(1) & "2" & Chr(2) & "3" & Chr(3) & "4" & Chr(4) & "0xff" & Chr(255) & "End"
         End If
     End Sub
 
-    Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
+    Private Sub MessageText_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MessageText.KeyPress
 
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
+    Private Sub MessageText_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MessageText.TextChanged
 
     End Sub
 
@@ -820,7 +820,7 @@ Public Class WMX
         End If
     End Sub
 
-    Private Sub GroupBox6_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupBox6.Enter
+    Private Sub ErrorsGroup_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ErrorsGroup.Enter
 
     End Sub
 
@@ -869,8 +869,8 @@ Public Class WMX
                 End Select
 
 
-                Mssg.ByteCount = CStr(TextBox1.Text.Length)
-                Mssg.DataBytes = BinaryEncodeWMX(TextBox1.Text.ToArray, Mssg.ByteCount)
+                Mssg.ByteCount = CStr(MessageText.Text.Length)
+                Mssg.DataBytes = BinaryEncodeWMX(MessageText.Text.ToArray, Mssg.ByteCount)
 
                 Mssg.Destination = CurrentAutoID
                 Mssg.Sequence = 0
@@ -937,11 +937,11 @@ Public Class WMX
 
     End Sub
 
-    Private Sub GroupBox1_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupBox1.Enter
+    Private Sub FrameTypeGroup_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FrameTypeGroup.Enter
 
     End Sub
 
-    Private Sub GroupBox1_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GroupBox1.MouseDoubleClick
+    Private Sub FrameTypeGroup_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles FrameTypeGroup.MouseDoubleClick
         If MyIDlist Is Nothing Then
             MyIDlist = New IDlist
         End If

@@ -24,7 +24,7 @@ Partial Class DisplayParser
     Private Sub InitializeComponent()
         Me.RTB_Parser = New System.Windows.Forms.RichTextBox
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.ClearButton = New System.Windows.Forms.Button
         Me.PauseButton = New System.Windows.Forms.Button
         Me.Parse_AUXRF = New System.Windows.Forms.RadioButton
         Me.MessageCount = New System.Windows.Forms.Label
@@ -46,7 +46,7 @@ Partial Class DisplayParser
         '
         Me.GroupBox1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.GroupBox1.Controls.Add(Me.MessageCount)
-        Me.GroupBox1.Controls.Add(Me.Button1)
+        Me.GroupBox1.Controls.Add(Me.ClearButton)
         Me.GroupBox1.Controls.Add(Me.PauseButton)
         Me.GroupBox1.Controls.Add(Me.Parse_AUXRF)
         Me.GroupBox1.Location = New System.Drawing.Point(0, 310)
@@ -56,15 +56,15 @@ Partial Class DisplayParser
         Me.GroupBox1.TabStop = False
         Me.GroupBox1.Text = "Parsing Method"
         '
-        'Button1
+        'ClearButton
         '
-        Me.Button1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.Button1.Location = New System.Drawing.Point(589, 20)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(75, 23)
-        Me.Button1.TabIndex = 2
-        Me.Button1.Text = "Clear"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.ClearButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.ClearButton.Location = New System.Drawing.Point(589, 20)
+        Me.ClearButton.Name = "ClearButton"
+        Me.ClearButton.Size = New System.Drawing.Size(75, 23)
+        Me.ClearButton.TabIndex = 2
+        Me.ClearButton.Text = "Clear"
+        Me.ClearButton.UseVisualStyleBackColor = True
         '
         'PauseButton
         '
@@ -115,7 +115,7 @@ Partial Class DisplayParser
     Friend WithEvents RTB_Parser As System.Windows.Forms.RichTextBox
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents Parse_AUXRF As System.Windows.Forms.RadioButton
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents ClearButton As System.Windows.Forms.Button
     Friend WithEvents PauseButton As System.Windows.Forms.Button
     Friend WithEvents MessageCount As System.Windows.Forms.Label
 End Class

@@ -406,7 +406,7 @@ Public Class DisplayParser
     ' =================================
     ' Clear Displayed output
     '  ====================================
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub ClearButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearButton.Click
         ' Only the text is cleared. The packet count and any partially parsed packet remain.
         Me.RTB_Parser.Clear()
     End Sub

@@ -21,7 +21,7 @@ Public Class FirmwareTests
 
     Private Function OpenUpdate(ByVal file As String) As FirmwareUpdate
         Assert.True(Harness.Discover())
-        OnUi(Sub() M().BeginInvoke(New Action(Sub() M().ToolStripMenuItem5.PerformClick())))
+        OnUi(Sub() M().BeginInvoke(New Action(Sub() M().UpdateFirmwareMenuItem.PerformClick())))
         Assert.True(Harness.FileDialog(file, "Open"))
         Dim form As FirmwareUpdate = OnUi(Function() M().MyFirmwareUpdate)
         Assert.True(WaitFor(Function() form.ByteCount = New IO.FileInfo(file).Length))
@@ -35,7 +35,7 @@ Public Class FirmwareTests
         Assert.Equal("D45", OnUi(Function() form.CurrentRev.Text))
         Assert.Equal("BOOT_2012", OnUi(Function() form.BootloadTypeBox.Text))
         Harness.Radio.Received = Nothing
-        OnUi(Sub() form.Button3.PerformClick())
+        OnUi(Sub() form.SendFirmwareButton.PerformClick())
         Assert.True(WaitFor(Function() Harness.Radio.Received IsNot Nothing, 60))
         Assert.Equal(IO.File.ReadAllBytes(file), Harness.Radio.Received)
         Assert.True(WaitFor(Function() form.BootloaderState = FirmwareUpdate.BootStates.IDLE))
@@ -48,7 +48,7 @@ Public Class FirmwareTests
     <Fact>
     Public Sub StopCancelsTheTransfer()
         Dim form As FirmwareUpdate = OpenUpdate(FirmwareFile(40000))
-        OnUi(Sub() form.Button3.PerformClick())
+        OnUi(Sub() form.SendFirmwareButton.PerformClick())
         Assert.True(WaitFor(Function() form.MyXmodem.TotalBlocksSent > 3, 30))
         OnUi(Sub() form.StopButton.PerformClick())
         Assert.True(WaitFor(Function() form.BootloaderState = FirmwareUpdate.BootStates.IDLE And Not form.MyXmodem.TransferInProgress, 15))
@@ -61,7 +61,7 @@ Public Class FirmwareTests
     Public Sub FirmwareBelowTheBootRevisionIsRefused()
         Harness.WithRadio("RV-M7", "C30", Sub()
             Assert.True(Harness.Discover())
-            OnUi(Sub() M().BeginInvoke(New Action(Sub() M().ToolStripMenuItem5.PerformClick())))
+            OnUi(Sub() M().BeginInvoke(New Action(Sub() M().UpdateFirmwareMenuItem.PerformClick())))
             Assert.Contains("firmware version D40 or later", Harness.Answer("Cancel"))
             Assert.False(OnUi(Function() M().MyFirmwareUpdate.Visible))
         End Sub)

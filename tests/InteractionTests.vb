@@ -68,7 +68,7 @@ Public Class InteractionTests
     <Fact>
     Public Sub StatisticsAreShownInTheTerminal()
         Discover()
-        OnUi(Sub() M().Button4.PerformClick())
+        OnUi(Sub() M().GPSStatisticsButton.PerformClick())
         Assert.True(Heard("> Stat 1"))
         Assert.True(WaitFor(Function() M().TerminalWindow.Text.Contains("Statistics 1")))
         Harness.Disconnect()
@@ -119,9 +119,9 @@ Public Class InteractionTests
         Discover()
         OnUi(Sub()
                  M().FactoryBox.Visible = True
-                 M().Button3.PerformClick()
-                 M().Button8.PerformClick()
-                 M().Button6.PerformClick()
+                 M().TXRandomButton.PerformClick()
+                 M().PO10Button.PerformClick()
+                 M().FactoryReadButton.PerformClick()
                  M().Ch5button.PerformClick()
              End Sub)
         Assert.True(Heard("> ATTD 1"))
@@ -211,10 +211,10 @@ Public Class InteractionTests
                  scope.CenterFreq.Text = "451.000"
                  scope.NumberOfFreq.Value = 7
                  scope.DiskLogCheck.Checked = True
-                 scope.Button1.PerformClick()
+                 scope.StartButton.PerformClick()
              End Sub)
         Assert.True(WaitFor(Function() IO.File.Exists(log) AndAlso IO.File.ReadAllLines(log).Select(Function(l) l.Split(","c)(1).Trim).Distinct.Count = 7, 60))
-        OnUi(Sub() scope.Button1.PerformClick())
+        OnUi(Sub() scope.StartButton.PerformClick())
         ' Each line: time, point, frequency, level. The carrier at 451.000 MHz, point 4, stands
         ' out; a reading that misses its point's wait may land on a neighbour.
         Dim readings = IO.File.ReadAllLines(log).Select(Function(l) l.Split(","c)).OrderByDescending(Function(f) Val(f(3))).ToList
@@ -237,12 +237,12 @@ Public Class InteractionTests
         OnUi(Sub()
                  scope.Channelized.Checked = True
                  scope.DiskLogCheck.Checked = True
-                 scope.Button1.PerformClick()
+                 scope.StartButton.PerformClick()
              End Sub)
         Assert.True(WaitFor(Function() IO.File.Exists(log) AndAlso IO.File.ReadAllLines(log).Any(Function(l) l.Split(","c)(1).Trim = "3"), 60))
         Dim heard As Integer = Harness.RadioLog.ToString.Length
         OnUi(Sub()
-                 scope.Button1.PerformClick()
+                 scope.StartButton.PerformClick()
                  scope.Channelized.Checked = False
                  scope.ExitButton.PerformClick()
              End Sub)

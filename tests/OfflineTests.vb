@@ -33,7 +33,7 @@ Public Class OfflineTests
     <Fact>
     Public Sub ExpertViewAddsTheBandwidthNodes()
         PickModel("RV-M7-SM")
-        OnUi(Sub() M().ToolStripMenuItem9.PerformClick())
+        OnUi(Sub() M().ExpertMenuItem.PerformClick())
         Assert.Equal(viewMODES.EXPERT, OnUi(Function() ProgramOperation))
         Assert.Equal(3, OnUi(Function() M().FreqTree.Nodes(0).Nodes.Count))
         ' Narrow is picked on the bandwidth node, once with the RX node still selected.
@@ -46,7 +46,7 @@ Public Class OfflineTests
         OnUi(Sub() M().FreqTree.SelectedNode = channel.Nodes(2))
         PickFromMenu(channel.Nodes(2), 1)
         Assert.Equal("N", OnUi(Function() channel.Nodes(2).Text))
-        OnUi(Sub() M().ToolStripMenuItem8.PerformClick())
+        OnUi(Sub() M().BasicMenuItem.PerformClick())
         Assert.Equal(viewMODES.BASIC, OnUi(Function() ProgramOperation))
         Assert.Equal(2, OnUi(Function() M().FreqTree.Nodes(0).Nodes.Count))
     End Sub
@@ -59,7 +59,7 @@ Public Class OfflineTests
         OnUi(Sub() M().Interaction.SelectedTab = M().TabPage1)
         Assert.True(OnUi(Function() M().MYIDlabel.Visible And M().TOIDlabel.Visible And M().ListenIDlabel.Visible))
         OnUi(Sub() M().Interaction.SelectedTab = M().TabPage2)
-        OnUi(Sub() M().Button5.PerformClick())
+        OnUi(Sub() M().DefaultsButton.PerformClick())
         OnUi(Sub() M().Interaction.SelectedTab = M().TabPage1)
         Assert.True(OnUi(Function() M().MYIDlabel.Visible And M().TOIDlabel.Visible And M().ListenIDlabel.Visible))
     End Sub
@@ -83,7 +83,7 @@ Public Class OfflineTests
                  CType(GetType(TreeView).GetField("edit_text_box", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(M().FreqTree), TextBox).Text = "149.125"
                  rx.EndEdit(False)
              End Sub)
-        OnUi(Sub() M().BeginInvoke(New Action(Sub() M().ToolStripMenuItem3.PerformClick())))
+        OnUi(Sub() M().BeginInvoke(New Action(Sub() M().SaveSetupMenuItem.PerformClick())))
         Assert.True(Harness.FileDialog(file, "Save"))
         Assert.True(WaitFor(Function() IO.File.Exists(file)))
         Dim rxs = Text.RegularExpressions.Regex.Matches(IO.File.ReadAllText(file), "<RXfreq>([^<]*)</RXfreq>")
@@ -143,13 +143,13 @@ Public Class OfflineTests
     End Sub
 
     Private Sub SaveSetup(ByVal file As String)
-        OnUi(Sub() M().BeginInvoke(New Action(Sub() M().ToolStripMenuItem3.PerformClick())))
+        OnUi(Sub() M().BeginInvoke(New Action(Sub() M().SaveSetupMenuItem.PerformClick())))
         Assert.True(Harness.FileDialog(file, "Save"))
         Assert.True(WaitFor(Function() IO.File.Exists(file)))
     End Sub
 
     Private Sub LoadSetup(ByVal file As String)
-        OnUi(Sub() M().BeginInvoke(New Action(Sub() M().ToolStripMenuItem2.PerformClick())))
+        OnUi(Sub() M().BeginInvoke(New Action(Sub() M().LoadSetupMenuItem.PerformClick())))
         Assert.True(Harness.FileDialog(file, "Open"))
     End Sub
 
@@ -168,14 +168,14 @@ Public Class OfflineTests
     <Fact>
     Public Sub ASetupThatCannotBeWrittenIsReported()
         PickModel("RV-M7")
-        OnUi(Sub() M().BeginInvoke(New Action(Sub() M().ToolStripMenuItem3.PerformClick())))
+        OnUi(Sub() M().BeginInvoke(New Action(Sub() M().SaveSetupMenuItem.PerformClick())))
         Assert.True(Harness.FileDialog("/proc/setup.rdax", "Save"))
         Assert.Contains("could not be saved", Harness.Answer("OK"))
     End Sub
 
     <Fact>
     Public Sub AboutShowsProductAndVersion()
-        OnUi(Sub() M().ToolStripMenuItem14.PerformClick())
+        OnUi(Sub() M().AboutMenuItem.PerformClick())
         Dim about As Form = OnUi(Function() Application.OpenForms.OfType(Of AboutBox1).First)
         Assert.Contains("Radio Manager", OnUi(Function() about.Controls(0).Text))
         Assert.Contains("Version 1.0.0.0", OnUi(Function() about.Controls(0).Text))
@@ -184,7 +184,7 @@ Public Class OfflineTests
 
     <Fact>
     Public Sub MyIpAddressListsTheAddresses()
-        OnUi(Sub() M().BeginInvoke(New Action(Sub() M().ToolStripMenuItem10.PerformClick())))
+        OnUi(Sub() M().BeginInvoke(New Action(Sub() M().MyIPAddressMenuItem.PerformClick())))
         Assert.Contains("Interface count:", Harness.Answer("OK"))
     End Sub
 End Class

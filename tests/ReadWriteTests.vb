@@ -161,7 +161,7 @@ Public Class ReadWriteTests
         OnUi(Sub() M().ModelNumBox.SelectedItem = "RV-M7")
         OnUi(Sub() M().MyIDBox.Text = "0FFF")
         Assert.Equal("0FFF", OnUi(Function() CurrentRadio.MyID.Value))
-        OnUi(Sub() M().Button5.PerformClick())
+        OnUi(Sub() M().DefaultsButton.PerformClick())
         Assert.Equal("1234", OnUi(Function() CurrentRadio.MyID.Value))
         Assert.Equal("1234", OnUi(Function() M().MyIDBox.Text))
     End Sub

@@ -16,7 +16,7 @@ Public Class WmxTests
         Dim w As WMX = OnUi(Function()
                                 Dim f As WMX = Global.WindowsApplication1.My.MyProject.Forms.WMX
                                 f.Show()
-                                f.Button2.PerformClick()
+                                f.ClearButton.PerformClick()
                                 f.tbl_ID.Rows.Clear()
                                 Return f
                             End Function)
@@ -35,7 +35,7 @@ Public Class WmxTests
                  w.BinaryDebugCheck.Checked = True
                  w.FrameFormat.SelectedIndex = 0
                  w.DestinationBox.Text = "0005"
-                 w.TextBox1.Text = "hi" & ChrW(13) & "there"
+                 w.MessageText.Text = "hi" & ChrW(13) & "there"
                  w.SendButton.PerformClick()
              End Sub)
         Assert.True(WaitFor(Function() Rows(w).Count = 1))
@@ -46,7 +46,7 @@ Public Class WmxTests
         Assert.Equal("0005|-87|66|hi" & vbCr & "there", Rows(w)(0))
         OnUi(Sub()
                  w.FrameFormat.SelectedIndex = 1
-                 w.TextBox1.Text = "ATVR"
+                 w.MessageText.Text = "ATVR"
                  w.SendButton.PerformClick()
              End Sub)
         Assert.True(WaitFor(Function() Rows(w).Count = 2))
@@ -62,7 +62,7 @@ Public Class WmxTests
         Dim w As WMX = OpenWmx()
         OnUi(Sub()
                  w.FrameFormat.SelectedIndex = 0
-                 w.TextBox1.Text = "auto"
+                 w.MessageText.Text = "auto"
                  w.FirstID.Text = "0001"
                  w.LastID.Text = "0003"
                  w.AutoInterval.Value = Math.Max(w.AutoInterval.Minimum, Math.Min(w.AutoInterval.Maximum, 300))
@@ -72,7 +72,7 @@ Public Class WmxTests
         OnUi(Sub() w.StartAuto.PerformClick())
         Dim sources As List(Of String) = Rows(w).Select(Function(r) r.Split("|"c)(0)).ToList
         Assert.Equal({"0001", "0002", "0003"}, sources.Distinct.OrderBy(Function(x) x).ToArray)
-        Harness.Raise(OnUi(Function() w.GroupBox1), "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0))
+        Harness.Raise(OnUi(Function() w.FrameTypeGroup), "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0))
         Dim list As DataGridView = OnUi(Function() Application.OpenForms.OfType(Of IDlist).First.DataGridView1)
         Dim counts = OnUi(Function() list.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToDictionary(Function(r) CStr(r.Cells("ID").Value), Function(r) CInt(r.Cells("IDcount").Value)))
         Assert.Equal(sources.Count, counts.Values.Sum)
@@ -115,7 +115,7 @@ Public Class WmxTests
         Dim viewer As SerialViewer = OnUi(Function()
                                               Dim v As SerialViewer = Global.WindowsApplication1.My.MyProject.Forms.SerialViewer
                                               v.Show()
-                                              v.Button1.PerformClick()
+                                              v.ClearButton.PerformClick()
                                               Return v
                                           End Function)
         Harness.Radio.SendBytes(Enumerable.Repeat(CByte(AscW("A")), 100).Concat({CByte(5)}).ToArray)
@@ -129,7 +129,7 @@ Public Class WmxTests
     <Fact>
     Public Sub DisplayParserDecodesAnAuxrfReport()
         OnUi(Sub()
-                 M().ToolStripMenuItem9.PerformClick()
+                 M().ExpertMenuItem.PerformClick()
                  M().DisplayParserTSMI.PerformClick()
              End Sub)
         Dim p As DisplayParser = OnUi(Function() M().MyDisplayParser)
@@ -142,7 +142,7 @@ Public Class WmxTests
         Assert.Contains("Protocol: EchoLink", text)
         OnUi(Sub()
                  p.Hide()
-                 M().ToolStripMenuItem8.PerformClick()
+                 M().BasicMenuItem.PerformClick()
              End Sub)
         Harness.Disconnect()
     End Sub
