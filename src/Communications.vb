@@ -19,7 +19,7 @@ Public Module Communications
 
 
   Public Sub LoadComPortBox(ByVal LB As ComboBox, ByVal MaxPortsToScan As Integer)
-    Dim Where As String = 0
+    Dim Where As Integer = 0
     LB.Items.Clear()
     Dim LocalTryComPort As New IO.Ports.SerialPort
     For TryPort As Integer = 1 To MaxPortsToScan
@@ -44,7 +44,7 @@ Public Module Communications
           LB.Items.Add(portname)
           ' Where counts the ports already listed, so it is the index of the one just added, and
           ' the last port found ends up selected.
-          LB.SelectedIndex = CInt(Where)
+          LB.SelectedIndex = Where
           LB.ValueMember = CStr(TryPort)
           Where += 1
         End If

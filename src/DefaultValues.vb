@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports System.Xml.Serialization
 Public Class DefaultValues
     Public MyCommands As List(Of GridRowValue)
-    Public GricValFname As String = "DataGridSettings.xml"
+    Public GridValFname As String = "DataGridSettings.xml"
 
     Private Sub DefaultValues_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim MaxRowNumber As Integer = 0
@@ -12,10 +12,10 @@ Public Class DefaultValues
         MyCommands = New List(Of GridRowValue)
 
         Try
-            If My.Computer.FileSystem.FileExists(GricValFname) Then
+            If My.Computer.FileSystem.FileExists(GridValFname) Then
                 oXML = New XMLsaver
                 Try
-                    oXML.RestoreXMLobject(GricValFname, MyCommands)
+                    oXML.RestoreXMLobject(GridValFname, MyCommands)
                     If MyCommands.Count > 0 Then
                         'Get Max Rownumber
                         For Each Dv As GridRowValue In MyCommands
@@ -124,8 +124,8 @@ Public Class DefaultValues
                     Try
                         ' The "0000" padding keeps Mid from running short when "0x" sits at the
                         ' end of the value.
-                        Dim EszenString As String = Mid(p & "0000", I1 + 2, 2)
-                        Dim Escval As Integer = HexAsciiToInt(EszenString)
+                        Dim EscHexString As String = Mid(p & "0000", I1 + 2, 2)
+                        Dim Escval As Integer = HexAsciiToInt(EscHexString)
                         ' Replaces the four characters "0xHH" with one character. For p =
                         ' "A0x41B", I1 = 2: Left gives "A" and Right(p, 6 - 5) gives "B".
                         p = Strings.Left(p, I1 - 1) & Chr(Escval) & Strings.Right(p, p.Length - (I1 + 3))
@@ -181,7 +181,7 @@ Public Class DefaultValues
         If MyCommands.Count <= 0 Then Exit Sub
         Dim oXML As XMLsaver = New XMLsaver
         Try
-            oXML.SaveToXML(GricValFname, MyCommands, MyCommands.GetType)
+            oXML.SaveToXML(GridValFname, MyCommands, MyCommands.GetType)
         Catch ex As Exception
             MsgBox("The table could not be saved." & vbCr & ex.Message)
 

@@ -31,7 +31,7 @@ Public Class FirmwareUpdate
     Friend Shared DirectoryName As String = ""
     Friend MAXFILEBYTES As Integer
     Friend FileNameToLoad As String
-    Friend FirmExention As String
+    Friend FirmExtension As String
     Friend BinaryData() As Byte
     Friend ByteCount As Integer
     Friend TargetBootMethod As BOOTLOADERS
@@ -192,7 +192,7 @@ Public Class FirmwareUpdate
         Try
             OpenFileDialog1.DefaultExt = ".txt"
             ByteCount = 0
-            OpenFileDialog1.Filter = "Radio Firmware files (*." & FirmExention & ")| *." & FirmExention
+            OpenFileDialog1.Filter = "Radio Firmware files (*." & FirmExtension & ")| *." & FirmExtension
             OpenFileDialog1.Title = "Select File to Update Firmware"
             CurrentRev.Text = TargetFirmwareVer
             BootloadTypeBox.Text = TargetBootMethod.ToString
@@ -247,7 +247,7 @@ Public Class FirmwareUpdate
             While fsel = False
                 OpenFileDialog1.InitialDirectory = DirectoryName
                 OpenFileDialog1.FileName = ""
-                OpenFileDialog1.DefaultExt = FirmExention
+                OpenFileDialog1.DefaultExt = FirmExtension
                 ' Replaces the filter set in InitializeForms.
                 OpenFileDialog1.Filter = "Product Firmware (bin)|*.bin| All Files (*.*)|*.*"
                 If OpenFileDialog1.ShowDialog() = DialogResult.Cancel Then

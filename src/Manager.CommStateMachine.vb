@@ -687,8 +687,7 @@ Partial Public Class Manager
     ''' </summary>
     Private Sub LEDcombo_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LEDcombo.SelectedIndexChanged
         Try
-            Dim SettingFromCombo As Setting = New Setting
-            SettingFromCombo = CType(LEDcombo.SelectedValue, Setting)
+            Dim SettingFromCombo As Setting = CType(LEDcombo.SelectedValue, Setting)
             If SettingFromCombo Is Nothing = False Then
                 CurrentRadio.LEDmodes.Value = SettingFromCombo.Value
             End If

@@ -61,10 +61,8 @@ Partial Public Class Manager
 
     Private Sub MyIPAddressToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyIPAddressToolStripMenuItem.Click
         Dim st As String = ""
-        Dim alist As New ArrayList
-        ' The result replaces the empty list created above. The message lists the count first,
-        ' then one address per line.
-        alist = TelnetClient.FindMyIPv4List
+        ' The message lists the count first, then one address per line.
+        Dim alist As ArrayList = TelnetClient.FindMyIPv4List
         st = "Interface count:" + alist.Count.ToString + vbCrLf
 
         For Each entry As String In alist
@@ -367,8 +365,7 @@ Partial Public Class Manager
                 TrigCLBs = New List(Of CheckedListBox)
                 TrigCLBs.Clear()
 
-                Dim Tval As New CheckedListBox
-                Tval = In0List
+                Dim Tval As CheckedListBox = In0List
                 ' Removing before adding keeps one handler per box when this method runs again for
                 ' another model.
                 RemoveHandler Tval.ItemCheck, AddressOf TrigCheckBox_ItemChecked
@@ -379,7 +376,6 @@ Partial Public Class Manager
                 ' no trigger bits their visibility is left as it was.
                 If Rad.GPSfeatures.TrigBits.Count >= 2 Then
 
-                    Tval = New CheckedListBox
                     Tval = Trig1CLB
                     Tval.Visible = True
                     RemoveHandler Tval.ItemCheck, AddressOf TrigCheckBox_ItemChecked
@@ -394,7 +390,6 @@ Partial Public Class Manager
 
                 If Rad.GPSfeatures.TrigBits.Count >= 3 Then
 
-                    Tval = New CheckedListBox
                     Tval = Trig2CLB
                     Tval.Visible = True
                     RemoveHandler Tval.ItemCheck, AddressOf TrigCheckBox_ItemChecked

@@ -44,7 +44,6 @@ Partial Public Class Manager
     Private Sub FreqCMS_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
         Try
             Dim tmpTree As TreeView = FreqTree
-            Dim tmpCMenuStrip As System.Windows.Forms.ContextMenuStrip = e.ClickedItem.GetCurrentParent()
             Dim tmpString As String = e.ClickedItem.Text
             ' Acts on child index 0 or 1, the RX or TX node, and opens it for editing as a second
             ' click does, so FreqTree_AfterLabelEdit takes the typed frequency.
@@ -61,7 +60,6 @@ Partial Public Class Manager
     Private Sub Bandwidth_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
         Try
             Dim tmpTree As TreeView = FreqTree
-            Dim tmpCMenuStrip As System.Windows.Forms.ContextMenuStrip = e.ClickedItem.GetCurrentParent()
             Dim tmpString As String = e.ClickedItem.Text
             ' Acts on child index 2 alone, the bandwidth node, which takes the letter; the RX and TX
             ' nodes keep their frequencies.
@@ -83,7 +81,6 @@ Partial Public Class Manager
                 tmpSelectedNode = tmpTree.SelectedNode.Index
                 If tmpSelectedNode >= 0 Then
                     If Not tmpTree.SelectedNode.Parent Is Nothing Then
-                        Dim tmpParentNode As Integer = tmpTree.SelectedNode.Parent.Index
                     End If
                 End If
 
@@ -118,8 +115,7 @@ Partial Public Class Manager
     Private Sub MyIPAddressMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyIPAddressMenuItem.Click
         Try
             Dim tmpstr As String = ""
-            Dim tmpal As ArrayList = New ArrayList
-            tmpal = TelnetClient.FindMyIPv4List()
+            Dim tmpal As ArrayList = TelnetClient.FindMyIPv4List()
             ' Shows "Interface count:N", then one address per line.
             tmpstr = "Interface count:" & tmpal.Count.ToString & vbCrLf
             For Each ip As String In tmpal
@@ -139,12 +135,12 @@ Partial Public Class Manager
         OpenFileDialog1.InitialDirectory = ManagerDataDir
         Dim openResult As DialogResult = OpenFileDialog1.ShowDialog()
         If openResult = DialogResult.OK And OpenFileDialog1.CheckFileExists Then
-            Dim str As Integer
+            Dim LastSlash As Integer
             ' InStrRev gives the 1-based position of the last backslash. For "C:\Data\r1.rdax"
             ' that is 8 of 15 characters, so Right keeps the last 7: "r1.rdax".
-            str = InStrRev(OpenFileDialog1.FileName, "\")
-            If str > 0 Then
-                ConfigFileText.Text = Microsoft.VisualBasic.Right(OpenFileDialog1.FileName, OpenFileDialog1.FileName.Length - str)
+            LastSlash = InStrRev(OpenFileDialog1.FileName, "\")
+            If LastSlash > 0 Then
+                ConfigFileText.Text = Microsoft.VisualBasic.Right(OpenFileDialog1.FileName, OpenFileDialog1.FileName.Length - LastSlash)
             Else
                 ConfigFileText.Text = OpenFileDialog1.FileName
             End If

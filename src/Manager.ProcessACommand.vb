@@ -14,11 +14,8 @@ Partial Public Class Manager
         Dim X, Y As Integer
         Dim ValueCount As Integer
         Dim ThisFreq As Frequency = Nothing
-        Dim AmountUsed As Double = 0
-        Dim errmsg As String = ""
         Dim CommandVal As Boolean
         Dim ParmCount As Integer
-        Dim CmdOK As Boolean
         Dim CmdList As List(Of Object) = Nothing
 
 
@@ -28,7 +25,6 @@ Partial Public Class Manager
             Return False
         End If
         ParmS = Trim(ParmS)
-        CmdOK = True
 
         ' CommandVal is True when the numeric value of the parameter is 1. Val reads only the
         ' leading number, so "1" and "1 ON" both give True, and "" gives False.

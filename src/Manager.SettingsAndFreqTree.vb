@@ -87,7 +87,6 @@ Partial Public Class Manager
     End Sub
 
     Private Sub TrigCheckBox_ItemChecked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles In0List.ItemCheck
-        Dim k As Integer = 0
         ' SetItemCheckState below raises ItemCheck again on this same list. The Static flag makes
         ' those nested calls return at once.
         Static dualEventRecur As Boolean = False
@@ -327,9 +326,7 @@ Partial Public Class Manager
 
     Private Sub OTABaudList_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OTABaudList.SelectedIndexChanged
         Try
-            Dim myselection As New Setting
-
-            myselection = OTABaudList.SelectedValue
+            Dim myselection As Setting = OTABaudList.SelectedValue
 
             If myselection IsNot Nothing Then CurrentRadio.OTAbaud.Value = myselection.Value
             Update4.Checked = True

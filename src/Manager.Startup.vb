@@ -69,14 +69,14 @@ Partial Public Class Manager
             HorizontalScroll.Visible = True
 
             'This section assigns icons to the feature tree
-            Dim DummyList As New ImageList
-            DummyList.Images.Add("IMG_CH", My.Resources.ch)
-            DummyList.Images.Add("IMG_RX", My.Resources.rx)
-            DummyList.Images.Add("IMG_TX", My.Resources.tx)
-            DummyList.Images.Add("IMG_WIDE", My.Resources.wide)
-            DummyList.Images.Add("IMG_NARROW", My.Resources.narrow)
-            DummyList.Images.Add("IMG_BANDWIDTH", My.Resources.bandwidth)
-            FreqTree.ImageList = DummyList
+            Dim FreqTreeImages As New ImageList
+            FreqTreeImages.Images.Add("IMG_CH", My.Resources.ch)
+            FreqTreeImages.Images.Add("IMG_RX", My.Resources.rx)
+            FreqTreeImages.Images.Add("IMG_TX", My.Resources.tx)
+            FreqTreeImages.Images.Add("IMG_WIDE", My.Resources.wide)
+            FreqTreeImages.Images.Add("IMG_NARROW", My.Resources.narrow)
+            FreqTreeImages.Images.Add("IMG_BANDWIDTH", My.Resources.bandwidth)
+            FreqTree.ImageList = FreqTreeImages
 
             AutoDetect.Checked = False
             ' Defaults only; LoadConfig below can replace them.

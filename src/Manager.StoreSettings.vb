@@ -181,11 +181,7 @@ Partial Public Class Manager
     ''' </summary>
     Private Sub MyIDBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyIDBox.KeyPress, TOIDbox.KeyPress, AddrMask.KeyPress, ListenAddr.KeyPress
         Try
-            Dim k As Char = e.KeyChar
-            Dim mystr As String = k
-            mystr = mystr.ToUpper
-            k = mystr.Chars(0)
-            e.KeyChar = k
+            e.KeyChar = Char.ToUpper(e.KeyChar)
         Catch ex As Exception
 
         End Try
@@ -217,7 +213,7 @@ Partial Public Class Manager
     End Sub
 
     Private Sub ChannelNumber_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChannelNumber.ValueChanged
-        If ChannelNumber.Value <= CType(FreqTree.Nodes.Count, Decimal) Then
+        If ChannelNumber.Value <= FreqTree.Nodes.Count Then
             FreqTree.CollapseAll()
             ' Channels are numbered from 1 and tree nodes from 0. The guard above keeps the index
             ' within the tree.
@@ -307,7 +303,6 @@ Partial Public Class Manager
     Private Sub AddrMask_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles AddrMask.KeyPress
         Dim ch As Char = e.KeyChar
         ch = UCase(ch)
-        Dim lp As Integer = Asc(ch)
 
         ' UCase makes this independent of whether the shared uppercasing KeyPress handler runs
         ' first. Backspace (8) is let through so edits stay possible.
@@ -374,13 +369,11 @@ Partial Public Class Manager
     End Sub
 
     Sub StoreRadioSettings()
-        Dim bclValue As String
         PutInCommandQueue(CurrentRadio.MyID)
 
         PutInCommandQueue(CurrentRadio.TOID)
         PutInCommandQueue(CurrentRadio.IDMask)
         PutInCommandQueue(CurrentRadio.ListenID)
-        bclValue = IsTrue(BCLcheck.Checked)
         PutInCommandQueue(CurrentRadio.BusyChanLock)
         PutInCommandQueue(CurrentRadio.GroupNumber)
 
@@ -549,7 +542,6 @@ Partial Public Class Manager
                     ' bit.
                     For Each item In chk.CheckedItems
                         index = chk.Items.IndexOf(item)
-                        Dim txt As String = index.ToString()
                         If index >= 0 Then
 
                             Select Case index

@@ -6,7 +6,7 @@ Public Class Spectrum
         Dim MinRead As Single
         Dim MaxRead As Single
         Dim LastRead As Single
-        Dim Requesed As Boolean
+        Dim Requested As Boolean
         Dim Xposition As Integer
     End Structure
 #End Region
@@ -21,7 +21,7 @@ Public Class Spectrum
     Private Running As Boolean
     Private CurrentReadingIndex As Integer
     Private SpecAnTimer As Single
-    Private MaxAmplitued As Single
+    Private MaxAmplitude As Single
     Private MinAmplitude As Single
     Private Marker As Integer
 #End Region
@@ -44,7 +44,7 @@ Public Class Spectrum
         Running = False
         ' A centre below 100 is replaced with 460.000.
         If Val(CenterFreq.Text) < 100 Then CenterFreq.Text = "460.000"
-        MaxAmplitued = -50
+        MaxAmplitude = -50
         MinAmplitude = -130
         SAtimer.Enabled = True
         Marker = 0
@@ -101,7 +101,7 @@ Public Class Spectrum
         Else
             TracePen.Width = 4
         End If
-        Dim SwingSpan As Single = MaxAmplitued - MinAmplitude
+        Dim SwingSpan As Single = MaxAmplitude - MinAmplitude
         ' This gives one grid line per 10 dB between the label values: (-50 - -130)/10 = 8
         ' divisions, about 20 px each on a 163 px panel. VertScale must stay at 10 dB to match.
         Dim WholeStep As Integer = CInt(Display.Height / ((Val(MaxLabel.Text) - Val(MinLabel.Text)) / 10))
@@ -236,12 +236,12 @@ Public Class Spectrum
             StartButton.Text = "Stop"
             ' Each point is requested only once. The flag is cleared when a reading arrives, on
             ' timeout, or when the scan wraps to slot 0.
-            If Not SAdisplay(CurrentReadingIndex).Requesed Then
+            If Not SAdisplay(CurrentReadingIndex).Requested Then
                 If Channelized.Checked Then
                     ' Channel mode forces 6 points. Channels 1 to 6 are selected by index + 1, and
                     ' Frequency holds the channel number until a reading replaces it.
                     NumberOfFreq.Value = 6
-                    PutInCommandQueue("ATHP", CStr((CType(CurrentReadingIndex.ToString, Double)) + 1))
+                    PutInCommandQueue("ATHP", CStr(CurrentReadingIndex + 1))
                     PutInCommandQueue("ATFR", "")
                     SAdisplay(CurrentReadingIndex).Frequency = CurrentReadingIndex + 1
                 Else
@@ -254,7 +254,7 @@ Public Class Spectrum
                     PutInCommandQueue("ATFR", Fstring)
                 End If
                 PutInCommandQueue("ATRQ", "")
-                SAdisplay(CurrentReadingIndex).Requesed = True
+                SAdisplay(CurrentReadingIndex).Requested = True
                 ' The flag is cleared on every request, so only a reading flagged after this
                 ' request is taken for this point.
                 Manager.RSSIval.Tag = False
@@ -279,7 +279,7 @@ Public Class Spectrum
                 Else
                     FileLabel.Text = ""
                 End If
-                SAdisplay(CurrentReadingIndex).Requesed = False
+                SAdisplay(CurrentReadingIndex).Requested = False
                 CurrentReadingIndex += 1
                 SpecAnTimer = 0
                 Display.Refresh()
@@ -287,7 +287,7 @@ Public Class Spectrum
             ' SpecAnTimer counts nominal Interval milliseconds, not elapsed time. Past 100, the
             ' point keeps its old reading and the scan moves on.
             If SpecAnTimer > 100 Then
-                SAdisplay(CurrentReadingIndex).Requesed = False
+                SAdisplay(CurrentReadingIndex).Requested = False
                 CurrentReadingIndex += 1
                 SpecAnTimer = 0
                 Display.Refresh()
@@ -299,7 +299,7 @@ Public Class Spectrum
         ' On wrap, slot 0 is cleared so the next tick requests it again.
         If CurrentReadingIndex >= NumberOfFreq.Value Then
             CurrentReadingIndex = 0
-            SAdisplay(CurrentReadingIndex).Requesed = False
+            SAdisplay(CurrentReadingIndex).Requested = False
         End If
     End Sub
 

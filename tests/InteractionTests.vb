@@ -176,7 +176,7 @@ Public Class InteractionTests
         Assert.Equal("0077", OnUi(Function() again.ValuesGrid.Rows(1).Cells(1).Value))
         Assert.Equal("119", OnUi(Function() again.ValuesGrid.Rows(118).Cells(1).Value))
         OnUi(Sub() again.Close())
-        IO.File.Delete(again.GricValFname)
+        IO.File.Delete(again.GridValFname)
         Harness.Disconnect()
     End Sub
 
