@@ -56,9 +56,9 @@ Public Module Communications
       Catch ex As Exception
       End Try
     Next TryPort
-    ' These texts equal TCPCLIENT_TXT and TCPSERVER_TXT and always come after the serial ports.
-    LB.Items.Add("TCP Client")
-    LB.Items.Add("TCP Server")
+    ' The TCP methods always come after the serial ports.
+    LB.Items.Add(TCPCLIENT_TXT)
+    LB.Items.Add(TCPSERVER_TXT)
   End Sub
 #End Region
 

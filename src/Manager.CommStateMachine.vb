@@ -95,7 +95,7 @@ Partial Public Class Manager
                             MyCommPipe.Close()
                         End If
                     Case CommunicationPipe.CommunicationMethod.TCPserver
-                        OnLineButton.Text = "Stop Server"
+                        OnLineButton.Text = STOP_SERVER
                         StatusTextTop.Text = "Server listening on " & MyCommPipe.HostPort.ToString
                 End Select
 
@@ -206,11 +206,11 @@ Partial Public Class Manager
                     DiscoverButton.Text = "Disconnect"
                 End If
                 ' The user gets 30 to enter the password before the attempt fails.
-                If ComTimer > 30 Then ComState = csSTATE.FAILED_ENTERING : PassWordForm.Close()
+                If ComTimer > MAX_PASS_WAIT Then ComState = csSTATE.FAILED_ENTERING : PassWordForm.Close()
 
 
             Case csSTATE.SENDPASSWORD_STATE
-                If ComTimer > 1.5 Then
+                If ComTimer > ENTERED_PASS_WAIT Then
                     ComState = csSTATE.FAILED_ENTERING
                 End If
                 If NewComms.Response = RadioResponses.GotOK Then
@@ -474,7 +474,7 @@ Partial Public Class Manager
                 End If
 
             Case csSTATE.WAIT4RESPONSE
-                If ComTimer > 1.5 Then
+                If ComTimer > COMMAND_WAIT Then
                     ComState = csSTATE.NO_RESPONSE
                 End If
                 If NewComms.Response = RadioResponses.GotOK Then
@@ -493,7 +493,7 @@ Partial Public Class Manager
 
 
             Case csSTATE.WAIT4PINGANSWER
-                If ComTimer > 5 Then
+                If ComTimer > COMMAND_WAIT_PING Then
                     ComState = csSTATE.NO_RESPONSE
                     If PingResult.Visible = True Then
                         PingResult.Text = "Can't Send"

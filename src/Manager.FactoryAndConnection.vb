@@ -329,7 +329,7 @@ Partial Public Class Manager
         ManagerIOport = ComPortList.SelectedItem
 
         ' Items are matched by their literal text. Any other entry is taken as a serial port name.
-        If ComPortList.SelectedItem = "TCP Client" Then
+        If ComPortList.SelectedItem = TCPCLIENT_TXT Then
             MyCommPipe.SetCommMethod(CommunicationPipe.CommunicationMethod.TCPclient)
 
             TelnetMode()
@@ -339,7 +339,7 @@ Partial Public Class Manager
 
         End If
 
-        If ComPortList.SelectedItem = "TCP Server" Then
+        If ComPortList.SelectedItem = TCPSERVER_TXT Then
             MyCommPipe.SetCommMethod(CommunicationPipe.CommunicationMethod.TCPserver)
             TCPServerMode()
             ' The server mode stores no host IP. The listening address goes through ServerAddrHint

@@ -551,12 +551,12 @@ Partial Public Class Manager
                     FreqTree.Nodes(ch1).Nodes.Add("TX")
 
                     FreqTree.Nodes(ch1).Nodes(0).Text = f.RXfreq.ToString
-                    FreqTree.Nodes(ch1).Nodes(0).ImageIndex = FreqTree.ImageList.Images.IndexOfKey("IMG_RX")
-                    FreqTree.Nodes(ch1).Nodes(0).SelectedImageIndex = FreqTree.ImageList.Images.IndexOfKey("IMG_RX")
+                    FreqTree.Nodes(ch1).Nodes(0).ImageIndex = FreqTree.ImageList.Images.IndexOfKey(IMG_RX)
+                    FreqTree.Nodes(ch1).Nodes(0).SelectedImageIndex = FreqTree.ImageList.Images.IndexOfKey(IMG_RX)
                     FreqTree.Nodes(ch1).Nodes(0).Checked = False
                     FreqTree.Nodes(ch1).Nodes(1).Text = f.TXfreq.ToString
-                    FreqTree.Nodes(ch1).Nodes(1).ImageIndex = FreqTree.ImageList.Images.IndexOfKey("IMG_TX")
-                    FreqTree.Nodes(ch1).Nodes(1).SelectedImageIndex = FreqTree.ImageList.Images.IndexOfKey("IMG_TX")
+                    FreqTree.Nodes(ch1).Nodes(1).ImageIndex = FreqTree.ImageList.Images.IndexOfKey(IMG_TX)
+                    FreqTree.Nodes(ch1).Nodes(1).SelectedImageIndex = FreqTree.ImageList.Images.IndexOfKey(IMG_TX)
                     FreqTree.Nodes(ch1).Nodes(1).Checked = False
 
                     ' The bandwidth node exists only for IF-programmable radios in EXPERT mode.
@@ -577,8 +577,8 @@ Partial Public Class Manager
                                 bwstr = "W"
                         End Select
                         FreqTree.Nodes(ch1).Nodes(2).Text = bwstr
-                        FreqTree.Nodes(ch1).Nodes(2).ImageIndex = FreqTree.ImageList.Images.IndexOfKey("IMG_BANDWIDTH")
-                        FreqTree.Nodes(ch1).Nodes(2).SelectedImageIndex = FreqTree.ImageList.Images.IndexOfKey("IMG_BANDWIDTH")
+                        FreqTree.Nodes(ch1).Nodes(2).ImageIndex = FreqTree.ImageList.Images.IndexOfKey(IMG_BANDWIDTH)
+                        FreqTree.Nodes(ch1).Nodes(2).SelectedImageIndex = FreqTree.ImageList.Images.IndexOfKey(IMG_BANDWIDTH)
                         FreqTree.Nodes(ch1).Nodes(2).Checked = False
                     End If
 

@@ -70,12 +70,12 @@ Partial Public Class Manager
 
             'This section assigns icons to the feature tree
             Dim FreqTreeImages As New ImageList
-            FreqTreeImages.Images.Add("IMG_CH", My.Resources.ch)
-            FreqTreeImages.Images.Add("IMG_RX", My.Resources.rx)
-            FreqTreeImages.Images.Add("IMG_TX", My.Resources.tx)
-            FreqTreeImages.Images.Add("IMG_WIDE", My.Resources.wide)
-            FreqTreeImages.Images.Add("IMG_NARROW", My.Resources.narrow)
-            FreqTreeImages.Images.Add("IMG_BANDWIDTH", My.Resources.bandwidth)
+            FreqTreeImages.Images.Add(IMG_CH, My.Resources.ch)
+            FreqTreeImages.Images.Add(IMG_RX, My.Resources.rx)
+            FreqTreeImages.Images.Add(IMG_TX, My.Resources.tx)
+            FreqTreeImages.Images.Add(IMG_WIDE, My.Resources.wide)
+            FreqTreeImages.Images.Add(IMG_NARROW, My.Resources.narrow)
+            FreqTreeImages.Images.Add(IMG_BANDWIDTH, My.Resources.bandwidth)
             FreqTree.ImageList = FreqTreeImages
 
             AutoDetect.Checked = False
@@ -118,7 +118,7 @@ Partial Public Class Manager
             Call NoFactorySettings()
 
             'Create a list of available com ports
-            Call Global.WindowsApplication1.Communications.LoadComPortBox(ComPortList, 24)
+            Call Global.WindowsApplication1.Communications.LoadComPortBox(ComPortList, maxCOMPORTS)
 
             'Establish a file for datalogging and a place to save config files
             Try
@@ -312,7 +312,7 @@ Partial Public Class Manager
 
                 ' The queue is flushed so commands from an earlier session are not sent.
                 Call FlushQueue()
-                CurrentOperation = 4
+                CurrentOperation = OPERATIONS.LINK_TEST
             Else
                 DiscoverButton.Text = "Discover Radio"
                 TerminalWindow.Clear()
@@ -377,7 +377,7 @@ Partial Public Class Manager
 
                 ' Both branches write the character unchanged; a carriage return goes out without
                 ' a line feed.
-                If a = Convert.ToChar(13) Then
+                If a = ControlChars.Cr Then
                     MyCommPipe.Write(a)
                 Else
                     MyCommPipe.Write(a)

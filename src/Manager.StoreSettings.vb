@@ -44,7 +44,7 @@ Partial Public Class Manager
                     Case CommunicationPipe.CommunicationMethod.TCPserver
                         ' For a socket, this button text means a server is listening. Pressing it
                         ' closes the server instead of opening a connection.
-                        If OnLineButton.Text = "Stop Server" Then
+                        If OnLineButton.Text = STOP_SERVER Then
                             ComState = csSTATE.IDLE
                             MyCommPipe.Close()
                         Else
@@ -306,7 +306,7 @@ Partial Public Class Manager
 
         ' UCase makes this independent of whether the shared uppercasing KeyPress handler runs
         ' first. Backspace (8) is let through so edits stay possible.
-        If InStr("1234567890ABCDEF*", ch) Or ch = Convert.ToChar(8) Then
+        If InStr("1234567890ABCDEF*", ch) Or ch = ControlChars.Back Then
 
             Update2.Checked = True
         Else
@@ -499,7 +499,7 @@ Partial Public Class Manager
                 ConvertMask(ss, b2, s2)
                 ' Str(3) yields " 3", so Trim gives "3"; rows are numbered from 1, and a carriage
                 ' return ends the line.
-                PutInCommandQueue("ATX", Trim(Str(i)) + " " + s1 + " " + b1 + " " + b2 + " " + s2 + Chr(13))
+                PutInCommandQueue("ATX", Trim(Str(i)) + " " + s1 + " " + b1 + " " + b2 + " " + s2 + vbCr)
             Next
         End If
     End Sub

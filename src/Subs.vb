@@ -709,7 +709,7 @@ Module Subs
     Public Sub PutInCommandQueue(ByVal Comd As String, ByVal Parm As String)
         Dim Q As Integer = 1
         If Comd.Count = 0 Then Exit Sub
-        While CommandQueue(Q).EntryInQueue And Q < 200
+        While CommandQueue(Q).EntryInQueue And Q < maxQUEUE
             Q = Q + 1
         End While
         Manager.QueueSize.Text = Str(Q)
@@ -719,7 +719,7 @@ Module Subs
     End Sub
 
     Public Sub FlushQueue()
-        For I As Integer = 1 To 200
+        For I As Integer = 1 To maxQUEUE
             CommandQueue(I).EntryInQueue = False
             CommandQueue(I).CommandToSend = ""
             CommandQueue(I).ParameterToSend = ""
@@ -735,14 +735,14 @@ Module Subs
     ''' </summary>
     Public Sub RemovedFromQueue()
         Dim LastEntry As Integer
-        For I As Integer = 1 To 199
+        For I As Integer = 1 To maxQUEUE - 1
             CommandQueue(I) = CommandQueue(I + 1)
             If CommandQueue(I).EntryInQueue Then LastEntry = I
         Next
-        CommandQueue(200).EntryInQueue = False
-        CommandQueue(200).CommandToSend = ""
-        CommandQueue(200).ParameterToSend = ""
-        CommandQueue(200).Status = RadioResponses.NothingYet
+        CommandQueue(maxQUEUE).EntryInQueue = False
+        CommandQueue(maxQUEUE).CommandToSend = ""
+        CommandQueue(maxQUEUE).ParameterToSend = ""
+        CommandQueue(maxQUEUE).Status = RadioResponses.NothingYet
         Manager.QueueSize.Text = Str(LastEntry)
     End Sub
 
