@@ -566,7 +566,7 @@ Public Class WMX
     End Function
 
     Public Function Build_WMX(ByVal M As WMSpacket) As System.Array
-        Dim Mssg(1000) As Char
+        Dim Mssg(MAX_WMX_LEN) As Char
         Dim I As Integer
         Dim Cntr As Integer = 0
         Mssg(Cntr) = Chr(WMX_SOH)
@@ -612,7 +612,7 @@ Public Class WMX
         Cntr += 1
         Mssg(Cntr) = Chr(WMX_ETX)
         Cntr += 1
-        Mssg(Cntr) = Chr(&H4)
+        Mssg(Cntr) = Chr(WMX_EOT)
         Return Mssg
 
     End Function
@@ -714,7 +714,7 @@ Public Class WMX
 
         Dim Cntr As Integer = 0
         For I As Integer = 0 To ByteCount - 1
-            If bdata(I) = Chr(&HFF) Or bdata(I) = Chr(&H3) Or bdata(I) = Chr(&H4) Or bdata(I) = Chr(&HD) Then
+            If bdata(I) = Chr(&HFF) Or bdata(I) = Chr(WMX_ETX) Or bdata(I) = Chr(WMX_EOT) Or bdata(I) = Chr(&HD) Then
                 UnitMssg(Cntr) = Chr(&HFF)
                 Cntr += 1
                 UnitMssg(Cntr) = Chr(&HFF - Asc(bdata(I)))
