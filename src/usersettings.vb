@@ -629,7 +629,7 @@ Public Class BinMaskedSetting
             If BitList Is Nothing Then Exit Sub
             If MyCheckListbox.Items.Count <= 0 Then Exit Sub
             If BitList.Count <= 0 Then Exit Sub
-            For ch As Integer = 0 To CInt(MyCheckListbox.Items.Count) - 1
+            For ch As Integer = 0 To MyCheckListbox.Items.Count - 1
                 For Each bfIn In BitList
                     LBItem = MyCheckListbox.Items(ch)
                     s = LBItem.Descr
