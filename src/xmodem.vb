@@ -1,7 +1,5 @@
 Imports System.Threading
 #Disable Warning BC42105 ' Function doesn't return a value on all code paths
-#Disable Warning BC42105 ' Function doesn't return a value on all code paths
-#Disable Warning BC42105 ' Function doesn't return a value on all code paths
 Public Class Xmodem
 
     Private Const MAX_BYTE_BUFF As Integer = 200000
@@ -61,7 +59,6 @@ Public Class Xmodem
 
     End Sub
 
-#Disable Warning BC42105 ' Function doesn't return a value on all code paths
     Friend Sub SendBytes(ByRef BytesSend() As Byte, Len As Integer, ChWriteFunction As CharWrite, StrWriteFunction As StringWrite)
         Try
             CancelTransfer = False
@@ -673,6 +670,4 @@ Public Class Xmodem
     Public Delegate Function StatusUpdate() As Boolean
     Public Delegate Function StringWrite(ByRef s As String) As Boolean
 End Class
-#Enable Warning BC42105 ' Function doesn't return a value on all code paths
-#Enable Warning BC42105 ' Function doesn't return a value on all code paths
 #Enable Warning BC42105 ' Function doesn't return a value on all code paths
